@@ -1,0 +1,4 @@
+''' <summary>
+''' Handlers receive TabPageChangeEventArgs rather than plain EventArgs.
+''' </summary>
+Public Delegate Sub SelectedTabPageChangeEventHandler(ByVal sender As Object, ByVal e As TabPageChangeEventArgs)

@@ -1,0 +1,32 @@
+''' <summary>
+''' An unassigned TipoStampa variable holds LibroGiornale, the zero member.
+''' </summary>
+Public Enum TipoStampa
+    LibroGiornale
+    SchedaConto
+    Situazione
+    Altro
+End Enum
+
+''' <summary>
+''' Being a structure, each assignment copies the Dal/Al range.
+''' </summary>
+Public Structure StampaLibroGiornale
+    Public Dal As Date
+    Public Al As Date
+End Structure
+
+Public Structure StampaSchedaConto
+    Public Conto As Int32
+    Public Dal As Date
+    Public Al As Date
+End Structure
+
+Public Structure StampaSituazione
+    Public Dal As Date
+    Public Al As Date
+End Structure
+
+Public Structure StampaAltro
+    Public PianoConti As Boolean
+End Structure
