@@ -2,3 +2,7 @@
 ''' Handlers receive TabPageChangeEventArgs rather than plain EventArgs.
 ''' </summary>
 Public Delegate Sub SelectedTabPageChangeEventHandler(ByVal sender As Object, ByVal e As TabPageChangeEventArgs)
+
+Public Class TabPageChangeEventArgs
+    Inherits EventArgs
+End Class

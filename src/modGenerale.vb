@@ -11,7 +11,6 @@ Module modGenerale
     ''' The A alias marshals ANSI strings. The return buffer must be allocated by the caller with
     ''' the length passed in cchReturnBuffer.
     ''' </summary>
-    Public Declare Function GetPrivateProfileStringByKeyName Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpszKey As String, ByVal lpszDefault As String, ByVal lpszReturnBuffer As String, ByVal cchReturnBuffer As Integer, ByVal lpszFile As String) As Integer
     ''' <summary>
     ''' Passing 0 as the key sends a null pointer, and the API then returns all key names of the
     ''' section, each ended by a null character.
@@ -22,7 +21,6 @@ Module modGenerale
     ''' separated by null characters.
     ''' </summary>
     Public Declare Function GetPrivateProfileStringSections Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As Integer, ByVal lpszKey As Integer, ByVal lpszDefault As String, ByVal lpszReturnBuffer As String, ByVal cchReturnBuffer As Integer, ByVal lpszFile As String) As Integer
-    Public Declare Function WritePrivateProfileStringByKeyName Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lplFileName As String) As Integer
     ''' <summary>
     ''' A null lpString (0) tells the API to remove the key.
     ''' </summary>
