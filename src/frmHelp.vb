@@ -114,7 +114,7 @@ Public Class frmHelp
 
     Public Event myKeyUp(ByVal k As Integer, ByVal PremutoCTRL As Boolean, ByVal PremutoALT As Boolean, ByVal PremutoSHIFT As Boolean)
 
-    Private Sub wbHelp_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs)
+    Private Sub wbHelp_PreviewKeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles wbHelp.PreviewKeyDown
 
         Try
             mStrRoutinePrec += vbCrLf & vbTab & Reflection.MethodInfo.GetCurrentMethod.Name

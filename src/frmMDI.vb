@@ -450,7 +450,7 @@ Public Class frmMDI
 
             fPrimaNota = New frmPrimaNota
 
-            fPrimaNota.MdiParent = Me
+            fPrimaNota.TopLevel = False
             fPrimaNota.Parent = SplitContainer2.Panel1
             fPrimaNota.Dock = DockStyle.Fill
             fPrimaNota.Tag = fPrimaNota.Name
@@ -509,7 +509,7 @@ Public Class frmMDI
 
 
             fRegistrazione = New frmRegistrazione
-            fRegistrazione.MdiParent = Me
+            fRegistrazione.TopLevel = False
             fRegistrazione.Parent = SplitContainer2.Panel1
             fRegistrazione.Dock = DockStyle.Fill
             fRegistrazione.Tag = fRegistrazione.Name
@@ -815,7 +815,7 @@ Public Class frmMDI
             End While
 
             fLibroMastro = New frmLibroMastro
-            fLibroMastro.MdiParent = Me
+            fLibroMastro.TopLevel = False
             fLibroMastro.Parent = SplitContainer2.Panel1
             fLibroMastro.Dock = DockStyle.Fill
             fLibroMastro.Tag = fLibroMastro.Name
@@ -1030,7 +1030,7 @@ Public Class frmMDI
 
             fHelp = New frmHelp
 
-            fHelp.MdiParent = Me
+            fHelp.TopLevel = False
             fHelp.Parent = SplitContainer2.Panel2
             ' The help page follows the tab: the chart page for tab 0 and the journal page for any
             ' other tab.

@@ -239,7 +239,7 @@ Partial Class frmModConto
         'cmbLivelli
         '
         Me.cmbLivelli.FormattingEnabled = True
-        Me.cmbLivelli.Items.AddRange(New Object() {"[Nessuno]", "[Tutti]"})
+        Me.cmbLivelli.Items.AddRange(New Object() {"[Tutti]", "[Nessuno]"})
         Me.cmbLivelli.Location = New System.Drawing.Point(124, 170)
         Me.cmbLivelli.Name = "cmbLivelli"
         Me.cmbLivelli.Size = New System.Drawing.Size(159, 21)

@@ -1361,9 +1361,54 @@ L0:
             dtp = New ToolStripControlHost(New DateTimePicker)
             dtp.Width = 100
             dtp.DisplayStyle = ToolStripItemDisplayStyle.Text
-            dtp.Text = Format(Now, strFormatoDataShort)
             CType(dtp.Control, DateTimePicker).Format = DateTimePickerFormat.Short
+            dtp.Text = Format(Now, strFormatoDataShort)
             t.Items.Add(dtp)
+        Catch ex As Exception
+            WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
+        End Try
+    End Sub
+
+    'Esegue un comando SQL i cui valori, nell'ordine dei "?", sono passati come parametri.
+    'Gli errori passano al chiamante, che annulla la sua transazione.
+    Public Function EseguiComando(ByVal sql As String, ByVal ParamArray valori() As Object) As Recordset
+        Dim cmd As New Command
+        Dim tipo As DataTypeEnum
+
+        mStrRoutinePrec = mStrRoutinePrec & vbNewLine & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
+
+        cmd.ActiveConnection = cn
+        cmd.CommandType = CommandTypeEnum.adCmdText
+        cmd.CommandText = sql
+        For Each v As Object In valori
+            If TypeOf v Is String Then
+                tipo = DataTypeEnum.adVarWChar
+            ElseIf TypeOf v Is Double Then
+                tipo = DataTypeEnum.adDouble
+            Else
+                tipo = DataTypeEnum.adInteger
+            End If
+            cmd.Parameters.Append(cmd.CreateParameter("", tipo, ParameterDirectionEnum.adParamInput, Math.Max(Len(v), 1), v))
+        Next
+        Return cmd.Execute()
+    End Function
+
+    'Imposta l'aspetto comune delle griglie
+    Public Sub ImpostaGriglia(ByVal dgv As DataGridView)
+        Try
+            mStrRoutinePrec = mStrRoutinePrec & vbNewLine & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
+
+            With dgv
+                .RowHeadersVisible = False
+                .AllowUserToResizeRows = False
+                .SelectionMode = DataGridViewSelectionMode.FullRowSelect
+                .RowsDefaultCellStyle.SelectionBackColor = colorSelection
+                .RowsDefaultCellStyle.SelectionForeColor = colorForeSelection
+                .AlternatingRowsDefaultCellStyle.BackColor = colorRighe
+                .BackgroundColor = colorBackground
+                .GridColor = colorGrid
+                .ColumnHeadersDefaultCellStyle.BackColor = colorHeader
+            End With
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try

@@ -563,7 +563,7 @@ L1:
         Try
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
-            wt = GetSetting(My.Application.Info.AssemblyName, "frmMessaggi", "windowHeight", "")
+            wt = GetSetting(My.Application.Info.AssemblyName, "frmMessaggi", "WindowHeight", "")
             If wt = "" Then
                 GetMsg = ""
                 Exit Function
@@ -571,7 +571,7 @@ L1:
                 wt = Mid(wt, 3)
             End If
 
-            wl = GetSetting(My.Application.Info.AssemblyName, "frmMessaggi", "windowLeft", "")
+            wl = GetSetting(My.Application.Info.AssemblyName, "frmMessaggi", "WindowLeft", "")
             If wl = "" Then
                 GetMsg = ""
                 Exit Function
@@ -579,7 +579,7 @@ L1:
                 wl = Mid(wl, 3)
             End If
 
-            wtp = GetSetting(My.Application.Info.AssemblyName, "frmMessaggi", "windowTop", "")
+            wtp = GetSetting(My.Application.Info.AssemblyName, "frmMessaggi", "WindowTop", "")
             If wtp = "" Then
                 GetMsg = ""
                 Exit Function

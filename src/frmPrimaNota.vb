@@ -1,0 +1,100 @@
+''' <summary>
+''' List of the entries of the journal, shown in frmMDI's upper right panel: one row an entry, with
+''' Registrazione_ID in cell 0 and the entry's Dare and Avere totals.
+''' </summary>
+Public Class frmPrimaNota
+
+    Public Event VisualizzaRegistrazione(ByVal ID As Integer)
+
+    Private mSQL As String
+
+    ''' <summary>
+    ''' The query of the entries to list. Setting it loads the grid.
+    ''' </summary>
+    Public Property SQL() As String
+        Get
+            Return mSQL
+        End Get
+        Set(ByVal value As String)
+            Try
+                mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
+                mSQL = value
+                CaricaGriglia()
+            Catch ex As Exception
+                WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
+            End Try
+        End Set
+    End Property
+
+    Public Sub CaricaGriglia()
+        Dim rs As New ADODB.Recordset
+        Dim i As Integer
+        Dim ID As Integer
+
+        Try
+            mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
+
+            With dgvPrimaNota
+                .Rows.Clear()
+                .Columns.Clear()
+                ImpostaGriglia(dgvPrimaNota)
+
+                .Columns.Add("ID", "ID")
+                .Columns("ID").Visible = False
+                .Columns.Add("Numero", "Numero")
+                .Columns.Add("Data", "Data")
+                .Columns.Add("Descrizione", "Descrizione")
+                .Columns("Descrizione").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+                .Columns.Add("Dare", "Dare")
+                .Columns.Add("Avere", "Avere")
+                .Columns("Dare").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                .Columns("Avere").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+
+                If Not RiapriRecordset(cn, rs, mSQL) Then Exit Sub
+
+                Do Until rs.EOF
+                    ID = rs.Fields("Registrazione_ID").Value
+                    i = .Rows.Add()
+                    .Rows(i).Cells("ID").Value = ID
+                    .Rows(i).Cells("Numero").Value = rs.Fields("Numero").Value
+                    .Rows(i).Cells("Data").Value = rs.Fields("Data").Value
+                    .Rows(i).Cells("Descrizione").Value = NotNull(rs.Fields("Descrizione").Value)
+                    .Rows(i).Cells("Dare").Value = Format(GetSumField("Dettaglio", "Importo", "Registrazione_ID = " & ID & " AND Tipo = 'D'"), strFormatoEuro)
+                    .Rows(i).Cells("Avere").Value = Format(GetSumField("Dettaglio", "Importo", "Registrazione_ID = " & ID & " AND Tipo = 'A'"), strFormatoEuro)
+                    rs.MoveNext()
+                Loop
+                rs.Close()
+            End With
+
+        Catch ex As Exception
+            WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
+        End Try
+    End Sub
+
+    Private Sub dgvPrimaNota_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvPrimaNota.CellDoubleClick
+        Try
+            mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
+
+            If e.RowIndex >= 0 Then RaiseEvent VisualizzaRegistrazione(dgvPrimaNota.Rows(e.RowIndex).Cells(0).Value)
+
+        Catch ex As Exception
+            WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
+        End Try
+    End Sub
+
+    Private Sub dgvPrimaNota_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvPrimaNota.KeyDown
+        Try
+            mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
+
+            ' Enter opens the entry instead of moving to the next row.
+            If e.KeyCode = Keys.Enter AndAlso dgvPrimaNota.CurrentRow IsNot Nothing Then
+                e.Handled = True
+                RaiseEvent VisualizzaRegistrazione(dgvPrimaNota.CurrentRow.Cells(0).Value)
+            End If
+
+        Catch ex As Exception
+            WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
+        End Try
+    End Sub
+
+End Class
