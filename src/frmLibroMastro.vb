@@ -91,10 +91,14 @@ Public Class frmLibroMastro
                 .Columns.Add("Numero", "Numero")
                 .Columns.Add("Descrizione", "Descrizione")
                 .Columns("Descrizione").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+                .Columns("Descrizione").MinimumWidth = 150
                 For Each c As String In New String() {"Dare", "Avere", "Saldo"}
                     .Columns.Add(c, c)
                     .Columns(c).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    .Columns(c).Width = 80
                 Next
+                .Columns("Data").Width = 75
+                .Columns("Numero").Width = 50
 
                 ids = ContiDelMastro()
                 If ids = "" Then Exit Sub

@@ -45,10 +45,15 @@ Public Class frmPrimaNota
                 .Columns.Add("Data", "Data")
                 .Columns.Add("Descrizione", "Descrizione")
                 .Columns("Descrizione").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+                .Columns("Descrizione").MinimumWidth = 150
                 .Columns.Add("Dare", "Dare")
                 .Columns.Add("Avere", "Avere")
                 .Columns("Dare").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                 .Columns("Avere").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                .Columns("Numero").Width = 50
+                .Columns("Data").Width = 75
+                .Columns("Dare").Width = 80
+                .Columns("Avere").Width = 80
 
                 If Not RiapriRecordset(cn, rs, mSQL) Then Exit Sub
 

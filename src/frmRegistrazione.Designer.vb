@@ -43,7 +43,7 @@ Partial Class frmRegistrazione
         '
         'txtNumero
         '
-        Me.txtNumero.Location = New System.Drawing.Point(70, 9)
+        Me.txtNumero.Location = New System.Drawing.Point(90, 9)
         Me.txtNumero.Name = "txtNumero"
         Me.txtNumero.Size = New System.Drawing.Size(60, 20)
         Me.txtNumero.TabIndex = 1
@@ -51,7 +51,7 @@ Partial Class frmRegistrazione
         'Label2
         '
         Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(145, 12)
+        Me.Label2.Location = New System.Drawing.Point(165, 12)
         Me.Label2.Name = "Label2"
         Me.Label2.TabIndex = 2
         Me.Label2.Text = "Data:"
@@ -59,7 +59,7 @@ Partial Class frmRegistrazione
         'dtpData
         '
         Me.dtpData.Format = System.Windows.Forms.DateTimePickerFormat.Short
-        Me.dtpData.Location = New System.Drawing.Point(185, 9)
+        Me.dtpData.Location = New System.Drawing.Point(205, 9)
         Me.dtpData.Name = "dtpData"
         Me.dtpData.Size = New System.Drawing.Size(100, 20)
         Me.dtpData.TabIndex = 3
@@ -67,7 +67,7 @@ Partial Class frmRegistrazione
         'Label3
         '
         Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(300, 12)
+        Me.Label3.Location = New System.Drawing.Point(12, 38)
         Me.Label3.Name = "Label3"
         Me.Label3.TabIndex = 4
         Me.Label3.Text = "Descrizione:"
@@ -75,18 +75,18 @@ Partial Class frmRegistrazione
         'txtDescrizione
         '
         Me.txtDescrizione.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.txtDescrizione.Location = New System.Drawing.Point(370, 9)
+        Me.txtDescrizione.Location = New System.Drawing.Point(90, 35)
         Me.txtDescrizione.Name = "txtDescrizione"
-        Me.txtDescrizione.Size = New System.Drawing.Size(302, 20)
+        Me.txtDescrizione.Size = New System.Drawing.Size(370, 20)
         Me.txtDescrizione.TabIndex = 5
         '
         'dgvDettaglio
         '
         Me.dgvDettaglio.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.dgvDettaglio.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgvDettaglio.Location = New System.Drawing.Point(12, 40)
+        Me.dgvDettaglio.Location = New System.Drawing.Point(12, 64)
         Me.dgvDettaglio.Name = "dgvDettaglio"
-        Me.dgvDettaglio.Size = New System.Drawing.Size(660, 200)
+        Me.dgvDettaglio.Size = New System.Drawing.Size(448, 176)
         Me.dgvDettaglio.TabIndex = 6
         '
         'btnSalva
@@ -132,7 +132,7 @@ Partial Class frmRegistrazione
         '
         Me.lblTotali.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.lblTotali.AutoSize = True
-        Me.lblTotali.Location = New System.Drawing.Point(270, 255)
+        Me.lblTotali.Location = New System.Drawing.Point(260, 255)
         Me.lblTotali.Name = "lblTotali"
         Me.lblTotali.TabIndex = 10
         '
@@ -141,7 +141,7 @@ Partial Class frmRegistrazione
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(212, Byte), Integer), CType(CType(231, Byte), Integer))
-        Me.ClientSize = New System.Drawing.Size(684, 285)
+        Me.ClientSize = New System.Drawing.Size(472, 285)
         Me.Controls.Add(Me.lblTotali)
         Me.Controls.Add(Me.btnChiudi)
         Me.Controls.Add(Me.btnAnnulla)

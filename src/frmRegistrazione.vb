@@ -143,6 +143,15 @@ Public Class frmRegistrazione
         End Try
     End Sub
 
+    Private Sub dgvDettaglio_DefaultValuesNeeded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles dgvDettaglio.DefaultValuesNeeded
+        Try
+            mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
+            e.Row.Cells("Tipo").Value = "Dare"
+        Catch ex As Exception
+            WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Opens the chart of accounts on the account of the current line; the account that it sends
     ''' goes into the line (a new line when there is none).
@@ -153,7 +162,7 @@ Public Class frmRegistrazione
 
             dgvDettaglio.EndEdit()
             If dgvDettaglio.CurrentRow Is Nothing OrElse dgvDettaglio.CurrentRow.IsNewRow Then
-                dgvDettaglio.CurrentCell = dgvDettaglio.Rows(dgvDettaglio.Rows.Add()).Cells("Codice")
+                dgvDettaglio.CurrentCell = dgvDettaglio.Rows(dgvDettaglio.Rows.Add("Dare")).Cells("Codice")
             End If
 
             fPianoConti = New frmPianoConti

@@ -4,7 +4,7 @@
 set -uo pipefail
 cd "$(dirname "$0")/.."
 dotnet build Zenverel.slnx -c Release -nologo -v q || exit 1
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 cd tests/bin/Release/net48
 LANG=it_IT.UTF-8 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
     mono "$runner" Zenverel.Tests.dll -noshadow -parallel none "$@" 2>&1 | grep -v "Gtk-WARNING\|fallback 'C' locale" | tee /tmp/zenverel-tests.txt
