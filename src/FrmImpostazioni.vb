@@ -56,9 +56,6 @@ Public Class frmImpostazioni
             'ERR-DEL_BLOCK
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodInfo.GetCurrentMethod.Name
 
-            ' Salva closes the dialog with OK once this click handler returns, whether the save
-            ' committed or rolled back.
-            btnSalva.DialogResult = Windows.Forms.DialogResult.OK
             btnAnnulla.DialogResult = Windows.Forms.DialogResult.Cancel
 
             'Carica i dati dei codici (se ci sono). Se no, lo prepara ad aggiungere
@@ -115,9 +112,9 @@ Public Class frmImpostazioni
 
         Catch ex As Exception
 
-            ' sCampoGruppo, sNomeCampoGruppo and sNomeCampo are parallel arrays. Index i in each
-            ' describes the same field, so all three must keep the same length and order (6
-            ' entries, 0 to 5).
+            ' sCampoGruppo, sNomeCampoGruppo, sNomeCampo and sNomeTabella are parallel arrays.
+            ' Index i in each describes the same field, so all four must keep the same length and
+            ' order (6 entries, 0 to 5).
             ReDim Preserve sCampoGruppo(5)
 
             sCampoGruppo(0) = "Societa"
@@ -145,9 +142,11 @@ Public Class frmImpostazioni
             sNomeCampo(4) = "IscrRegImprese"
             sNomeCampo(5) = "REA"
 
-            ReDim Preserve sNomeTabella(0)
+            ReDim Preserve sNomeTabella(5)
 
-            sNomeTabella(0) = "Impostazioni"
+            For i As Integer = 0 To 5
+                sNomeTabella(i) = "Impostazioni"
+            Next
 
             ' A False result from GestioneErroriSalvataggio commits the transaction, and True
             ' rolls it back.
@@ -162,6 +161,10 @@ Public Class frmImpostazioni
             End If
 
         End Try
+
+        ' Salva closes the dialog with OK once the save has committed or rolled back (a button's
+        ' own DialogResult would close it, and the recordset, before this handler runs on Mono).
+        Me.DialogResult = Windows.Forms.DialogResult.OK
 
     End Sub
 

@@ -66,8 +66,16 @@ Friend Module Supporto
         Return f
     End Function
 
+    ''' <summary>
+    ''' The control of that name in f, or with "" the first control of type T.
+    ''' </summary>
     Public Function Controllo(Of T As Control)(ByVal f As Control, ByVal Nome As String) As T
-        Return CType(f.Controls.Find(Nome, True)(0), T)
+        For Each c As Control In f.Controls
+            If TypeOf c Is T AndAlso (Nome = "" OrElse c.Name = Nome) Then Return CType(c, T)
+            Dim dentro As T = Controllo(Of T)(c, Nome)
+            If dentro IsNot Nothing Then Return dentro
+        Next
+        Return Nothing
     End Function
 
 End Module
@@ -99,12 +107,16 @@ Friend Class Risposte
     End Function
 
     Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
+        ' A form shown again (SetDbName shows the same frmDatabase in a loop) is answered again.
+        mVisti.RemoveAll(Function(v) Not v.Visible)
         For Each f As Form In Application.OpenForms
             If f.Modal AndAlso f.Visible AndAlso Not mVisti.Contains(f) Then
                 mVisti.Add(f)
                 Messaggi.Add(f.Text & ": " & TestiDi(f))
                 Dim a As Action(Of Form) = If(mAzioni.Count > 0, mAzioni.Dequeue(), Ok)
-                a(f)
+                ' Posted, not run here: the timer ticks again only once this handler has returned,
+                ' and an action may open boxes of its own.
+                f.BeginInvoke(a, f)
                 Exit For
             End If
         Next

@@ -6,8 +6,8 @@ cd "$(dirname "$0")/.."
 dotnet build Zenverel.slnx -c Release -nologo -v q || exit 1
 runner=$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 cd tests/bin/Release/net48
-LANG=it_IT.UTF-8 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
-    mono "$runner" Zenverel.Tests.dll -noshadow -parallel none "$@" 2>&1 | grep -v "Gtk-WARNING\|fallback 'C' locale" | tee /tmp/zenverel-tests.txt
+PATH="$PWD:$PATH" LANG=it_IT.UTF-8 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" \
+    timeout 1500 mono "$runner" Zenverel.Tests.dll -noshadow -parallel none "$@" 2>&1 | grep -v "Gtk-WARNING\|fallback 'C' locale" | tee /tmp/zenverel-tests.txt
 rc=${PIPESTATUS[0]}
 totali=$(grep -o "Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*" /tmp/zenverel-tests.txt | tail -1 | grep -o "[0-9]*" | tr '\n' ' ')
 read -r t e f s <<< "$totali"

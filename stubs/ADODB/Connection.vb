@@ -90,7 +90,8 @@ Namespace ADODB
         Friend Function Comando(ByVal sql As String, ByVal Valori As IEnumerable) As SqliteCommand
             If Db Is Nothing Then Throw Errore("La connessione è chiusa.")
             Dim cmd As SqliteCommand = Db.CreateCommand()
-            cmd.CommandText = sql
+            ' ISNULL is a keyword of SQLite: Jet's function ISNULL(x) goes by another name.
+            cmd.CommandText = Text.RegularExpressions.Regex.Replace(sql, "\bISNULL\s*\(", "JET_ISNULL(", Text.RegularExpressions.RegexOptions.IgnoreCase)
             cmd.Transaction = mTrans
             If Valori IsNot Nothing Then
                 For Each v As Object In Valori

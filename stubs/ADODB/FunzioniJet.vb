@@ -44,7 +44,7 @@ Namespace ADODB
         End Function
     End Class
 
-    <SqliteFunction(Name:="ISNULL", Arguments:=1, FuncType:=FunctionType.Scalar)>
+    <SqliteFunction(Name:="JET_ISNULL", Arguments:=1, FuncType:=FunctionType.Scalar)>
     Friend Class FunzioneIsNull
         Inherits SqliteFunction
         Public Overrides Function Invoke(ByVal args() As Object) As Object
