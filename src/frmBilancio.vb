@@ -128,7 +128,7 @@ Public Class frmBilancio
             For Each r As DataGridViewRow In dgvBilancio.Rows
                 If archiviato Then
                     rs = EseguiComando("SELECT Importo FROM Archivio WHERE Anno = ? AND Codice_Riga = ?", Anno, CInt(r.Cells(ColonneBilancio.CodiceRiga).Value))
-                    r.Cells(Colonna).Value = IIf(rs.EOF, "", Format(NotNull(rs.Fields(0).Value, True), strFormatoEuro))
+                    r.Cells(Colonna).Value = If(rs.EOF, "", Format(NotNull(rs.Fields(0).Value, True), strFormatoEuro))
                 ElseIf mModalita = WinMode.Bilancio Then
                     r.Cells(Colonna).Value = Format(Importo(CInt(r.Cells(ColonneBilancio.CodiceRiga).Value), Anno, importi), strFormatoEuro)
                 End If

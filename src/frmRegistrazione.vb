@@ -134,7 +134,7 @@ Public Class frmRegistrazione
             If e.RowIndex < 0 Then Exit Sub
             If dgvDettaglio.Columns(e.ColumnIndex).Name = "Codice" Then
                 rs = EseguiComando("SELECT Nome FROM Conti WHERE Codice = ? AND Anno = ?", CStr(NotNull(dgvDettaglio.Rows(e.RowIndex).Cells("Codice").Value)), AnnoCorrente)
-                dgvDettaglio.Rows(e.RowIndex).Cells("Conto").Value = IIf(rs.EOF, "", rs.Fields(0).Value)
+                dgvDettaglio.Rows(e.RowIndex).Cells("Conto").Value = If(rs.EOF, "", rs.Fields(0).Value)
             End If
             Totali()
 

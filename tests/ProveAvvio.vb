@@ -1,14 +1,70 @@
+' The start (issue 2), the login and the trial with its registration (issue 5).
 Public Class ProveAvvio
 
+    Private Shared Function Accedi(ByVal User As String, ByVal Password As String) As Action(Of Form)
+        Return Sub(f)
+                   Controllo(Of TextBox)(f, "txtUser").Text = User
+                   Controllo(Of TextBox)(f, "txtPassword").Text = Password
+                   f.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
     <Fact>
-    Public Sub LaFinestraPrincipaleSiApreSulDatabase()
+    Public Sub LaFinestraPrincipaleSiApreNellaVersioneTrial()
         Dim db As String = NuovoDatabase()
         Using r As New Risposte()
             Dim f As frmMDI = ApriMDI()
             Assert.Contains(db, f.Text)
             Assert.EndsWith("Versione trial", f.Text)
+            Assert.True(gTrial)
+            Assert.Equal(CStr(Serial()), VBGetPrivateProfileString("Zenverel", "SN", strIni))
+            Assert.Equal("", r.Testo())
             f.Dispose()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub IlLoginRifiutaUnaPasswordErrataEAccettaQuellaGiusta()
+        NuovoDatabase()
+        Sql("INSERT INTO UTENTI VALUES ('mario', 'segreta', 1)")
+        Using r As New Risposte(Accedi("mario", "sbagliata"), Risposte.Ok, Accedi("mario", "segreta"))
+            Assert.True(Login())
+            Assert.Contains("L'utente indicato non esiste.", r.Testo())
+        End Using
+        Assert.Equal("mario", strUser)
+        Assert.Equal(1, strLivello)
+    End Sub
+
+    <Fact>
+    Public Sub CambiaDatabaseDalLoginTornaAllaSceltaDelDatabase()
+        NuovoDatabase()
+        Sql("INSERT INTO UTENTI VALUES ('mario', 'segreta', 1)")
+        Using r As New Risposte(Sub(f) f.DialogResult = DialogResult.Ignore, Risposte.Annulla, Risposte.Ok, Accedi("mario", "segreta"))
+            Assert.True(Login())
+            Assert.Contains("Scegli il database da utilizzare", r.Messaggi(1))
+            Assert.Contains("Database non modificato", r.Messaggi(2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnActiveCodeErratoNonRegistraIlProgramma()
+        NuovoDatabase()
+        Init2()
+        Dim f As New frmInfoProgramma
+        f.Show()
+        Assert.Equal(CStr(Serial()), f.lblSN.Text)
+        Assert.Equal("Registra prodotto", f.lblAC.Text)
+        Using r As New Risposte(Sub(d)
+                                    Controllo(Of TextBox)(d, "TextBox1").Text = "ABCDEFGHIJKLMN"
+                                    d.DialogResult = DialogResult.OK
+                                End Sub)
+            f.Registra()
+            Assert.Contains("Serial number: " & Serial(), r.Messaggi(0))
+            Assert.Contains("Active code non valido!", r.Messaggi(1))
+        End Using
+        Assert.True(gTrial)
+        Assert.Equal("", VBGetPrivateProfileString("Zenverel", "AC", strIni))
+        f.Dispose()
     End Sub
 
 End Class

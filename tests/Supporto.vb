@@ -67,6 +67,28 @@ Friend Module Supporto
     End Function
 
     ''' <summary>
+    ''' Answers frmPianoConti (F8) as Enter on the account of that code does.
+    ''' </summary>
+    Public Function ScegliConto(ByVal Codice As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim tv As TreeView = Controllo(Of TreeView)(f, "tvPiano")
+                   tv.SelectedNode = tv.Nodes.Find(Codice, True)(0)
+                   f.GetType().GetMethod("tvPiano_PreviewKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, New Object() {tv, New PreviewKeyDownEventArgs(Keys.Enter)})
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' The form shown in frmMDI's upper right panel.
+    ''' </summary>
+    Public Function Pannello(Of T As Form)(ByVal f As frmMDI) As T
+        Return CType(f.SplitContainer2.Panel1.Controls(0), T)
+    End Function
+
+    Public Function Oggi() As String
+        Return Format(Today, "dd/MM/yyyy")
+    End Function
+
+    ''' <summary>
     ''' The control of that name in f, or with "" the first control of type T.
     ''' </summary>
     Public Function Controllo(Of T As Control)(ByVal f As Control, ByVal Nome As String) As T

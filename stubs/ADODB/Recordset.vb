@@ -250,6 +250,7 @@ Namespace ADODB
 
         Public Sub UpdateBatch(Optional ByVal AffectRecords As AffectEnum = AffectEnum.adAffectAll)
             Dim conflitti As Integer = 0
+            Dim attuale As Riga = If(EOF, Nothing, mVista(mPos))
             For Each r As Riga In Righe(AffectRecords)
                 If r.Stato <> Riga.StatoRiga.Invariata AndAlso mCn IsNot Nothing Then LeggiTabella()
                 Dim k As Integer = If(mChiave Is Nothing, -1, mCampi.Indice(mChiave))
@@ -298,7 +299,9 @@ Namespace ADODB
                     r.Accetta()
                 End If
             Next
+            ' The current row stays current.
             Filter = mFiltro
+            If attuale IsNot Nothing AndAlso mVista.Contains(attuale) Then mPos = mVista.IndexOf(attuale)
             If conflitti > 0 Then Throw Errore("Impossibile trovare la riga per l'aggiornamento. Alcuni valori potrebbero essere stati modificati dall'ultima lettura.", DB_E_CONCURRENCYVIOLATION)
         End Sub
 
