@@ -215,6 +215,18 @@ Module modStampa
             dlg.Text = mTitolo
             dlg.Icon = gIcon
             dlg.WindowState = FormWindowState.Maximized
+            ' Mono's preview leaves its Print button (the first of its ToolBar) without action, and
+            ' the document with the preview's controller.
+            For Each c As Control In dlg.Controls
+                If TypeOf c Is ToolBar Then
+                    AddHandler CType(c, ToolBar).ButtonClick, Sub(s, ev)
+                                                                  If ev.Button Is CType(s, ToolBar).Buttons(0) Then
+                                                                      doc.PrintController = New StandardPrintController
+                                                                      doc.Print()
+                                                                  End If
+                                                              End Sub
+                End If
+            Next
             dlg.ShowDialog()
             dlg.Dispose()
             doc.Dispose()
@@ -231,27 +243,27 @@ Module modStampa
         Dim ft As New Font("Arial", 12, FontStyle.Bold)
         Dim h As Single = f.GetHeight(g)
         Dim y As Single = e.MarginBounds.Top
-        Dim r As RectangleF
 
         Try
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
+            ' The page is laid out in hundredths of an inch; Mono's printer (not its preview) takes
+            ' them as points.
+            If Type.GetType("Mono.Runtime") IsNot Nothing And TypeOf CType(sender, PrintDocument).PrintController Is StandardPrintController Then g.ScaleTransform(0.72, 0.72)
             mPagina += 1
             For Each s As String In mIntestazione
-                g.DrawString(s, IIf(y = e.MarginBounds.Top, fb, f), Brushes.Black, e.MarginBounds.Left, y)
+                Scrivi(g, s, IIf(y = e.MarginBounds.Top, fb, f), e.MarginBounds.Left, y)
                 y += h
             Next
             y += h
-            g.DrawString(mTitolo, ft, Brushes.Black, e.MarginBounds.Left, y)
-            g.DrawString("Pagina " & mPagina, f, Brushes.Black, New RectangleF(e.MarginBounds.Left, y, e.MarginBounds.Width, h), New StringFormat With {.Alignment = StringAlignment.Far})
+            Scrivi(g, mTitolo, ft, e.MarginBounds.Left, y)
+            Scrivi(g, "Pagina " & mPagina, f, e.MarginBounds.Right - Larghezza("Pagina " & mPagina, f), y)
             y += ft.GetHeight(g)
-            g.DrawString(mPeriodo, f, Brushes.Black, e.MarginBounds.Left, y)
+            Scrivi(g, mPeriodo, f, e.MarginBounds.Left, y)
             y += h * 2
 
             StampaRiga(g, mColonne, fb, e.MarginBounds, y)
-            y += h
-            g.DrawLine(Pens.Black, e.MarginBounds.Left, y, e.MarginBounds.Right, y)
-            y += h / 2
+            y += h * 1.5
 
             Do While mRiga < mRighe.Count And y + h <= e.MarginBounds.Bottom
                 StampaRiga(g, mRighe(mRiga), IIf(mGrassetto(mRiga), fb, f), e.MarginBounds, y)
@@ -265,14 +277,36 @@ Module modStampa
         End Try
     End Sub
 
+    ' Text is placed at a point: Mono's printer leaves out text drawn into a rectangle.
+    Private Sub Scrivi(ByVal g As Graphics, ByVal s As String, ByVal f As Font, ByVal x As Single, ByVal y As Single)
+        g.DrawString(s, f, Brushes.Black, x, y)
+    End Sub
+
+    ' Width of a text in hundredths of an inch, the unit of the page. Mono's printer measures text
+    ' wrongly, and a 100 dpi bitmap does not.
+    Private Function Larghezza(ByVal s As String, ByVal f As Font) As Single
+        Using b As New Bitmap(1, 1)
+            b.SetResolution(100, 100)
+            Using g As Graphics = Graphics.FromImage(b)
+                Return g.MeasureString(s, f).Width
+            End Using
+        End Using
+    End Function
+
+    ' Each cell is cut to its column; amounts go to its right side.
     Private Sub StampaRiga(ByVal g As Graphics, ByVal Celle() As String, ByVal f As Font, ByVal Margini As Rectangle, ByVal y As Single)
         Dim x As Single = Margini.Left
         Dim w As Single
+        Dim s As String
 
         For i As Integer = 0 To mColonne.Length - 1
-            w = Math.Abs(mLarghezze(i)) * Margini.Width / 100
-            g.DrawString(Celle(i), f, Brushes.Black, New RectangleF(x, y, w - 4, f.GetHeight(g)), New StringFormat With {.Alignment = IIf(mLarghezze(i) < 0, StringAlignment.Far, StringAlignment.Near), .Trimming = StringTrimming.EllipsisCharacter, .FormatFlags = StringFormatFlags.NoWrap})
-            x += w
+            w = Math.Abs(mLarghezze(i)) * Margini.Width / 100 - 4
+            s = Celle(i)
+            Do While s <> "" AndAlso Larghezza(s, f) > w
+                s = s.Substring(0, s.Length - 1)
+            Loop
+            Scrivi(g, s, f, IIf(mLarghezze(i) < 0, x + w - Larghezza(s, f), x), y)
+            x += w + 4
         Next
     End Sub
 
