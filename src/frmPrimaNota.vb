@@ -46,14 +46,13 @@ Public Class frmPrimaNota
                 .Columns.Add("Descrizione", "Descrizione")
                 .Columns("Descrizione").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
                 .Columns("Descrizione").MinimumWidth = 150
-                .Columns.Add("Dare", "Dare")
-                .Columns.Add("Avere", "Avere")
-                .Columns("Dare").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-                .Columns("Avere").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                For Each c As String In New String() {"Dare", "Avere"}
+                    .Columns.Add(c, c)
+                    .Columns(c).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                    .Columns(c).Width = 80
+                Next
                 .Columns("Numero").Width = 50
                 .Columns("Data").Width = 75
-                .Columns("Dare").Width = 80
-                .Columns("Avere").Width = 80
 
                 If Not RiapriRecordset(cn, rs, mSQL) Then Exit Sub
 
