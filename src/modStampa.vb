@@ -15,13 +15,12 @@ Module modStampa
     Private mGrassetto As New List(Of Boolean)
     Private mIntestazione As New List(Of String)
     Private mRiga, mPagina As Integer
+    Private mMisura As Graphics
 
     Public Sub Stampa(ByVal tipo As TipoStampa, ByVal LibroGiornale As StampaLibroGiornale, ByVal SchedaConto As StampaSchedaConto, ByVal Situazione As StampaSituazione, ByVal Altro As StampaAltro)
         Try
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
-            mRighe.Clear()
-            mGrassetto.Clear()
             Select Case tipo
                 Case TipoStampa.LibroGiornale
                     PreparaLibroGiornale(LibroGiornale.Dal, LibroGiornale.Al)
@@ -283,14 +282,14 @@ Module modStampa
     End Sub
 
     ' Width of a text in hundredths of an inch, the unit of the page. Mono's printer measures text
-    ' wrongly, and a 100 dpi bitmap does not.
+    ' wrongly, and a 100 dpi bitmap does not: one serves every measure.
     Private Function Larghezza(ByVal s As String, ByVal f As Font) As Single
-        Using b As New Bitmap(1, 1)
+        If mMisura Is Nothing Then
+            Dim b As New Bitmap(1, 1)
             b.SetResolution(100, 100)
-            Using g As Graphics = Graphics.FromImage(b)
-                Return g.MeasureString(s, f).Width
-            End Using
-        End Using
+            mMisura = Graphics.FromImage(b)
+        End If
+        Return mMisura.MeasureString(s, f).Width
     End Function
 
     ' Each cell is cut to its column; amounts go to its right side.

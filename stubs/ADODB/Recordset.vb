@@ -67,19 +67,15 @@ Namespace ADODB
         End Property
 
         Public Sub Open(Optional ByVal Source As Object = Nothing, Optional ByVal ActiveConnection As Object = Nothing, Optional ByVal CursorType As CursorTypeEnum = CursorTypeEnum.adOpenUnspecified, Optional ByVal LockType As LockTypeEnum = LockTypeEnum.adLockUnspecified, Optional ByVal Options As Integer = -1)
-            mCn = CType(ActiveConnection, Connection)
-            mSql = CStr(Source)
-            mValoriSql = Nothing
-            If mSql <> "" Then Carica() Else mRighe.Clear()
-            mAperto = True
-            Filter = FilterGroupEnum.adFilterNone
+            Apri(CType(ActiveConnection, Connection), CStr(Source), Nothing)
         End Sub
 
+        ' Without SQL, the recordset of the appended fields opens empty.
         Friend Sub Apri(ByVal cn As Connection, ByVal sql As String, ByVal Valori As IEnumerable)
             mCn = cn
             mSql = sql
             mValoriSql = Valori
-            Carica()
+            If mSql <> "" Then Carica() Else mRighe.Clear()
             mAperto = True
             Filter = FilterGroupEnum.adFilterNone
         End Sub
