@@ -119,7 +119,7 @@ Public Class frmBilancio
     ''' </summary>
     Private Sub CaricaImporti(ByVal Anno As Integer, ByVal Colonna As ColonneBilancio)
         Dim rs As ADODB.Recordset
-        Dim archiviato As Boolean = ContaRecord("Archivio", "Anno = " & Anno) > 0
+        Dim archiviato As Boolean = EseguiComando("SELECT COUNT(*) FROM Archivio WHERE Anno = ?", Anno).Fields(0).Value > 0
         Dim importi As New Dictionary(Of Integer, Double)
 
         Try
@@ -200,7 +200,7 @@ Public Class frmBilancio
                 rs = EseguiComando("SELECT Conto_ID, Codice, Nome, Segno FROM Conti WHERE Codice_Riga = ? AND Anno = ? ORDER BY Codice", CInt(.Cells(ColonneBilancio.CodiceRiga).Value), AnnoCorrente)
                 Do Until rs.EOF
                     msg &= vbNewLine & rs.Fields("Codice").Value & " - " & rs.Fields("Nome").Value & " (" & rs.Fields("Segno").Value & "): " & _
-                        Format(GetSumField("Dettaglio D INNER JOIN Registrazioni R ON D.Registrazione_ID = R.Registrazione_ID", "IIF(D.Tipo = 'D', D.Importo, -D.Importo)", "D.Conto_ID = " & rs.Fields("Conto_ID").Value & " AND NOT R.Tipo = 'C'"), strFormatoEuro)
+                        Format(NotNull(EseguiComando("SELECT SUM(IIF(D.Tipo = 'D', D.Importo, -D.Importo)) FROM Dettaglio D INNER JOIN Registrazioni R ON D.Registrazione_ID = R.Registrazione_ID WHERE D.Conto_ID = ? AND NOT R.Tipo = 'C'", CInt(rs.Fields("Conto_ID").Value)).Fields(0).Value, True), strFormatoEuro)
                     rs.MoveNext()
                 Loop
                 If msg = "" Then msg = vbNewLine & "Nessun conto collegato."

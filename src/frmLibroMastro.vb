@@ -29,22 +29,22 @@ Public Class frmLibroMastro
     End Property
 
     ''' <summary>
-    ''' Conto_ID of the account and of its sub-accounts down to its NumLivelliVis levels, joined
-    ''' by commas; "" when the code has no account in AnnoCorrente.
+    ''' Conto_ID of the account and of its sub-accounts down to its NumLivelliVis levels; none
+    ''' when the code has no account in AnnoCorrente.
     ''' </summary>
-    Public Function ContiDelMastro() As String
+    Public Function ContiDelMastro() As List(Of Object)
         Dim rs As ADODB.Recordset
         Dim codici As New List(Of String)
         Dim livello As New List(Of String)
-        Dim ids As String
+        Dim ids As New List(Of Object)
         Dim livelli As Integer
 
         Try
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
             rs = EseguiComando("SELECT Conto_ID, NumLivelliVis FROM Conti WHERE Codice = ? AND Anno = ?", mCodice, AnnoCorrente)
-            If rs.EOF Then Return ""
-            ids = rs.Fields("Conto_ID").Value
+            If rs.EOF Then Return ids
+            ids.Add(CInt(rs.Fields("Conto_ID").Value))
             livelli = rs.Fields("NumLivelliVis").Value
             livello.Add(mCodice)
 
@@ -55,7 +55,7 @@ Public Class frmLibroMastro
                 For Each c As String In codici
                     rs = EseguiComando("SELECT Conto_ID, Codice FROM Conti WHERE Codice_Sup = ? AND Anno = ?", c, AnnoCorrente)
                     Do Until rs.EOF
-                        ids &= ", " & rs.Fields("Conto_ID").Value
+                        ids.Add(CInt(rs.Fields("Conto_ID").Value))
                         livello.Add(rs.Fields("Codice").Value)
                         rs.MoveNext()
                     Loop
@@ -66,14 +66,14 @@ Public Class frmLibroMastro
 
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
-            Return ""
+            Return New List(Of Object)
         End Try
     End Function
 
     Public Sub CaricaGriglia()
-        Dim rs As New ADODB.Recordset
+        Dim rs As ADODB.Recordset
         Dim sql As String
-        Dim ids As String
+        Dim ids As List(Of Object)
         Dim i As Integer
         Dim Dare, Avere, TotDare, TotAvere As Double
 
@@ -100,14 +100,17 @@ Public Class frmLibroMastro
                 .Columns("Data").Width = 75
                 .Columns("Numero").Width = 50
 
+                ' The root ("0") has no account, and its ledger is the Totali row alone.
                 ids = ContiDelMastro()
-                If ids = "" Then Exit Sub
+                If ids.Count = 0 Then GoTo Totali
 
+                ' One "?" an account, then the year.
                 sql = "SELECT R.Registrazione_ID, R.Data, R.Numero, R.Descrizione, D.Tipo, D.Importo"
                 sql &= " FROM Registrazioni R INNER JOIN Dettaglio D ON R.Registrazione_ID = D.Registrazione_ID"
-                sql &= " WHERE D.Conto_ID IN (" & ids & ") AND YEAR(R.Data) = " & AnnoCorrente
+                sql &= " WHERE D.Conto_ID IN (" & Mid(Replace(Space(ids.Count), " ", ", ?"), 3) & ") AND YEAR(R.Data) = ?"
                 sql &= " ORDER BY CDATE(R.Data), R.Numero"
-                If Not RiapriRecordset(cn, rs, sql) Then Exit Sub
+                ids.Add(AnnoCorrente)
+                rs = EseguiComando(sql, ids.ToArray())
 
                 Do Until rs.EOF
                     Dare = 0
@@ -128,7 +131,7 @@ Public Class frmLibroMastro
                     rs.MoveNext()
                 Loop
                 rs.Close()
-
+Totali:
                 i = .Rows.Add()
                 .Rows(i).Cells("ID").Value = ""
                 .Rows(i).Cells("Descrizione").Value = "Totali"

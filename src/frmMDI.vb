@@ -1206,6 +1206,10 @@ Public Class frmMDI
                 ApriImpostazioni()
             End If
 
+            ' Il controllo del blocco del piano dei conti (Timer1_Tick) parte a database aperto.
+            Timer1.Interval = 5000
+            Timer1.Enabled = True
+
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodInfo.GetCurrentMethod().Name)
 

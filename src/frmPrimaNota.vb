@@ -63,8 +63,8 @@ Public Class frmPrimaNota
                     .Rows(i).Cells("Numero").Value = rs.Fields("Numero").Value
                     .Rows(i).Cells("Data").Value = rs.Fields("Data").Value
                     .Rows(i).Cells("Descrizione").Value = NotNull(rs.Fields("Descrizione").Value)
-                    .Rows(i).Cells("Dare").Value = Format(GetSumField("Dettaglio", "Importo", "Registrazione_ID = " & ID & " AND Tipo = 'D'"), strFormatoEuro)
-                    .Rows(i).Cells("Avere").Value = Format(GetSumField("Dettaglio", "Importo", "Registrazione_ID = " & ID & " AND Tipo = 'A'"), strFormatoEuro)
+                    .Rows(i).Cells("Dare").Value = Format(NotNull(EseguiComando("SELECT SUM(Importo) FROM Dettaglio WHERE Registrazione_ID = ? AND Tipo = 'D'", ID).Fields(0).Value, True), strFormatoEuro)
+                    .Rows(i).Cells("Avere").Value = Format(NotNull(EseguiComando("SELECT SUM(Importo) FROM Dettaglio WHERE Registrazione_ID = ? AND Tipo = 'A'", ID).Fields(0).Value, True), strFormatoEuro)
                     rs.MoveNext()
                 Loop
                 rs.Close()
@@ -80,21 +80,6 @@ Public Class frmPrimaNota
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
             If e.RowIndex >= 0 Then RaiseEvent VisualizzaRegistrazione(dgvPrimaNota.Rows(e.RowIndex).Cells(0).Value)
-
-        Catch ex As Exception
-            WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
-        End Try
-    End Sub
-
-    Private Sub dgvPrimaNota_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvPrimaNota.KeyDown
-        Try
-            mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
-
-            ' Enter opens the entry instead of moving to the next row.
-            If e.KeyCode = Keys.Enter AndAlso dgvPrimaNota.CurrentRow IsNot Nothing Then
-                e.Handled = True
-                RaiseEvent VisualizzaRegistrazione(dgvPrimaNota.CurrentRow.Cells(0).Value)
-            End If
 
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)

@@ -77,7 +77,7 @@ Public Class frmRegistrazione
             End With
 
             If mRegID = 0 Then
-                txtNumero.Text = NotNull(GetField("Registrazioni", "Numero", "YEAR(Data) = " & AnnoCorrente, "Numero DESC"), True) + 1
+                txtNumero.Text = NotNull(EseguiComando("SELECT MAX(Numero) FROM Registrazioni WHERE YEAR(Data) = ?", AnnoCorrente).Fields(0).Value, True) + 1
                 dtpData.Value = IIf(Year(Now) = AnnoCorrente, Today, DateSerial(AnnoCorrente, 1, 1))
                 txtDescrizione.Text = ""
             Else
@@ -212,12 +212,13 @@ Public Class frmRegistrazione
                 Exit Sub
             End If
             If dtBlocco <> "" Then
-                If dtpData.Value.Date < CDate(dtBlocco) Then
+                ' The stored date counts too: an entry before the lock can't be moved after it.
+                If dtpData.Value.Date < CDate(dtBlocco) OrElse (mRegID <> 0 AndAlso CDate(EseguiComando("SELECT Data FROM Registrazioni WHERE Registrazione_ID = ?", mRegID).Fields(0).Value) < CDate(dtBlocco)) Then
                     myMsg(TypeMsg.Errore, "La data della registrazione è minore della data di blocco." & vbNewLine & "Per salvare la registrazione togliere il blocco", MsgTitolo)
                     Exit Sub
                 End If
             End If
-            If ContaRecord("Archivio", "Anno = " & AnnoCorrente) > 0 Then
+            If EseguiComando("SELECT COUNT(*) FROM Archivio WHERE Anno = ?", AnnoCorrente).Fields(0).Value > 0 Then
                 myMsg(TypeMsg.Errore, "Non è possibile salvare la registrazione poichè il bilancio dell'anno corrente è stato archiviato.", MsgTitolo)
                 Exit Sub
             End If
@@ -254,8 +255,8 @@ Public Class frmRegistrazione
 
             If mRegID = 0 Then
                 ' A number already taken moves the entries that follow it up by one.
-                If ContaRecord("Registrazioni", "Numero = " & CInt(txtNumero.Text) & " AND YEAR(Data) = " & AnnoCorrente) > 0 Then
-                    If Not frmMDI.SpostaNumerazione(CInt(txtNumero.Text), GetField("Registrazioni", "Numero", "YEAR(Data) = " & AnnoCorrente, "Numero DESC"), AnnoCorrente) Then
+                If EseguiComando("SELECT COUNT(*) FROM Registrazioni WHERE Numero = ? AND YEAR(Data) = ?", CInt(txtNumero.Text), AnnoCorrente).Fields(0).Value > 0 Then
+                    If Not frmMDI.SpostaNumerazione(CInt(txtNumero.Text), EseguiComando("SELECT MAX(Numero) FROM Registrazioni WHERE YEAR(Data) = ?", AnnoCorrente).Fields(0).Value, AnnoCorrente) Then
                         cn.RollbackTrans()
                         Exit Sub
                     End If

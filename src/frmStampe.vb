@@ -222,8 +222,8 @@ Public Class frmStampe
 
             ' An unknown code leaves both fields empty. With no numeric ID, the print then covers
             ' all accounts.
-            txtSchedaContoConto.Text = GetField("Conti", "Nome", "Codice = " & inQuotes(txtSchedaContoCodice.Text), "")
-            txtSchedaContoConto_ID.Text = GetField("Conti", "Conto_ID", "Codice = " & inQuotes(txtSchedaContoCodice.Text), "")
+            txtSchedaContoConto.Text = GetField("Conti", "Nome", "Codice = " & inQuotes(txtSchedaContoCodice.Text) & " AND Anno = " & AnnoCorrente, "")
+            txtSchedaContoConto_ID.Text = GetField("Conti", "Conto_ID", "Codice = " & inQuotes(txtSchedaContoCodice.Text) & " AND Anno = " & AnnoCorrente, "")
 
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod().Name)

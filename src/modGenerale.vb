@@ -8,10 +8,6 @@ Module modGenerale
     ''' </summary>
     Public mStrRoutinePrec As String
     ''' <summary>
-    ''' The A alias marshals ANSI strings. The return buffer must be allocated by the caller with
-    ''' the length passed in cchReturnBuffer.
-    ''' </summary>
-    ''' <summary>
     ''' Passing 0 as the key sends a null pointer, and the API then returns all key names of the
     ''' section, each ended by a null character.
     ''' </summary>

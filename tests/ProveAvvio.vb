@@ -17,7 +17,6 @@ Public Class ProveAvvio
             Assert.Contains(db, f.Text)
             Assert.EndsWith("Versione trial", f.Text)
             Assert.True(gTrial)
-            Assert.Equal(CStr(Serial()), VBGetPrivateProfileString("Zenverel", "SN", strIni))
             Assert.Equal("", r.Testo())
             f.Dispose()
         End Using

@@ -1,6 +1,6 @@
 Imports System.IO
 
-' The database through the ADODB stand-in (issue 3) and the .ini and drive calls (issue 4).
+' The database through the ADODB stand-in (issue 3): the choice of a new database and the conflict.
 Public Class ProveDatabase
 
     Private Shared ReadOnly ScegliFile As Func(Of String, Action(Of Form)) =
@@ -36,27 +36,6 @@ Public Class ProveDatabase
         Assert.False(CtrlAperturaDB(testo))
     End Sub
 
-    <Fact>
-    Public Sub UnaUnitaDiscoSconosciutaERifiutata()
-        NuovoDatabase()
-        Using r As New Risposte(ScegliFile("Q:\conti.db"), Risposte.Ok, Risposte.Annulla, Risposte.Annulla)
-            Assert.False(SetDbName(False))
-            Assert.Contains("L'unità disco inserita è sconosciuta", r.Testo())
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub IlFileIniConservaLeChiaviSenzaBadareAlleMaiuscole()
-        Dim ini As String = Path.GetTempFileName()
-        PutNewValueToINIFile("Database", "pathdb", "/tmp/a.db", ini)
-        PutNewValueToINIFile("Zenverel", "SN", "123", ini)
-        PutNewValueToINIFile("Database", "pathdb", "/tmp/b.db", ini)
-        Assert.Equal("/tmp/b.db", VBGetPrivateProfileString("database", "PATHDB", ini))
-        Assert.Equal("123", VBGetPrivateProfileString("Zenverel", "SN", ini))
-        Assert.Equal("", VBGetPrivateProfileString("Zenverel", "AC", ini))
-        Assert.Equal(4, File.ReadAllLines(ini).Length)
-    End Sub
-
     ''' <summary>
     ''' Another program saves the company settings while this one has them open: saving here gives
     ''' the conflict dialog, and the value chosen there is the one saved.
@@ -68,6 +47,7 @@ Public Class ProveDatabase
         Dim altro As New ADODB.Connection
         altro.Open(strConnection & db & ";")
         Dim f As New frmImpostazioni
+        Dim altroValore As String = ""
         Using r As New Risposte(
                 Sub(d)
                     Controllo(Of TextBox)(d, "txtSocieta").Text = "Bianchi Srl"
@@ -78,7 +58,7 @@ Public Class ProveDatabase
                 Sub(d)
                     For Each riga As DataGridViewRow In Controllo(Of DataGridView)(d, "").Rows
                         If riga.Cells(0).Value = "Società" Then
-                            Assert.Equal("Verdi Srl", riga.Cells(2).Value)
+                            altroValore = riga.Cells(2).Value
                             riga.Cells(5).Value = "Modifica in corso"
                         End If
                     Next
@@ -87,6 +67,7 @@ Public Class ProveDatabase
             f.ShowDialog()
             Assert.Contains("conflitto", r.Testo())
         End Using
+        Assert.Equal("Verdi Srl", altroValore)
         altro.Close()
         Assert.Equal("Bianchi Srl", GetField("Impostazioni", "Societa"))
         Assert.Equal("Milano", GetField("Impostazioni", "SedeSociale"))

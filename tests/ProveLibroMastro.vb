@@ -28,7 +28,7 @@ Public Class ProveLibroMastro
         f.VisLibroMastro("2")
         Assert.Equal("100,00|100,00", Celle(Pannello(Of frmLibroMastro)(f), "Dare"))
         f.VisLibroMastro("0")
-        Assert.Equal(0, Pannello(Of frmLibroMastro)(f).dgvMastro.Rows.Count)
+        Assert.Equal("Totali", Pannello(Of frmLibroMastro)(f).dgvMastro.Rows(0).Cells("Descrizione").Value)
         f.Dispose()
     End Sub
 

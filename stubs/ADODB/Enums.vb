@@ -14,17 +14,11 @@ Namespace ADODB
 
     Public Enum CursorTypeEnum
         adOpenUnspecified = -1
-        adOpenForwardOnly = 0
-        adOpenKeyset = 1
-        adOpenDynamic = 2
         adOpenStatic = 3
     End Enum
 
     Public Enum LockTypeEnum
         adLockUnspecified = -1
-        adLockReadOnly = 1
-        adLockPessimistic = 2
-        adLockOptimistic = 3
         adLockBatchOptimistic = 4
     End Enum
 
