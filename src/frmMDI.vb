@@ -803,6 +803,7 @@ Public Class frmMDI
 
     Public Sub VisLibroMastro(ByVal Codice As String)
         Dim f As Form
+        Dim focale As Control = If(txtCerca.Focused, txtCerca, If(tvPiano.Focused, tvPiano, Nothing))
 
         Try
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
@@ -824,6 +825,8 @@ Public Class frmMDI
 
             fLibroMastro.Codice = Codice
             fLibroMastro.Show()
+            ' Under Mono the form shown takes the focus: it goes back to the search box or the tree.
+            If focale IsNot Nothing Then focale.Focus()
 
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodInfo.GetCurrentMethod().Name)
@@ -2001,6 +2004,9 @@ Public Class frmMDI
                 ' The date picker stays disabled until the lock button is checked.
                 .Enabled = False
             End With
+            ' Mono's ToolStripControlHost passes on no change of the picker, and its picker raises
+            ' no TextChanged: its ValueChanged is handled.
+            AddHandler CType(dateTimePickerHost.Control, DateTimePicker).ValueChanged, AddressOf dateTimePickerHost_TextChanged
 
 
         Catch ex As Exception

@@ -119,7 +119,8 @@ L1:
                     End If
                 End If
 
-                If Database = strStruttura Then
+                ' Under Mono a path typed with "/" is compared with strStruttura, built with "\".
+                If Replace(Database, "\", "/") = Replace(strStruttura, "\", "/") Then
                     Call myMsg(TypeMsg.Errore, "Il file permette di creare dei database vuoti. Impossibile aprirlo.", MsgTitolo)
                     Database = ""
 
@@ -219,9 +220,10 @@ ErrorHandler:
             Call myMsg(TypeMsg.Errore, "Controllare che esista il file dbstruttura nella cartella di installazione", "Crea il database")
 
         End If
-        If Err.Number = 76 Then
+        ' Under Mono a missing folder gives 55 and the path may use "/".
+        If Err.Number = 76 Or Err.Number = 55 Then
             '                          (il percorso specificato non ha trovato)
-            Dim i = InStrRev(DestinationFile, "\", , vbTextCompare)
+            Dim i = InStrRev(Replace(DestinationFile, "\", "/"), "/", , vbTextCompare)
             Dim Path As String = Left(DestinationFile, i)
             If CreaDir(Path) Then
                 Resume
@@ -317,6 +319,9 @@ L1:
 
                     Case Windows.Forms.DialogResult.Ignore
                         If Not SetDbName(False) Then GoTo L1
+                        ' The program goes on with the chosen database.
+                        cn.Close()
+                        cn.Open(strConnection & strDatabase & ";")
                         Login = Login()
 
                     Case Windows.Forms.DialogResult.Cancel

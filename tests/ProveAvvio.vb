@@ -46,6 +46,23 @@ Public Class ProveAvvio
     End Sub
 
     <Fact>
+    Public Sub IlProgrammaProsegueSulDatabaseSceltoDalLogin()
+        Dim altro As String = NuovoDatabase()
+        Sql("INSERT INTO UTENTI VALUES ('luigi', 'altra', 1)")
+        NuovoDatabase()
+        Sql("INSERT INTO UTENTI VALUES ('mario', 'segreta', 1)")
+        Using r As New Risposte(Sub(f) f.DialogResult = DialogResult.Ignore,
+                                Sub(f)
+                                    Controllo(Of TextBox)(f, "txtPath").Text = altro
+                                    f.DialogResult = DialogResult.OK
+                                End Sub,
+                                Accedi("luigi", "altra"))
+            Assert.True(Login())
+        End Using
+        Assert.Equal("luigi", GetField("UTENTI", "User"))
+    End Sub
+
+    <Fact>
     Public Sub UnActiveCodeErratoNonRegistraIlProgramma()
         NuovoDatabase()
         Init2()

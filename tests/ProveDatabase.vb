@@ -12,7 +12,7 @@ Public Class ProveDatabase
     <Fact>
     Public Sub UnFileCheNonEsisteDiventaUnNuovoDatabaseRiapertoAlloStartSuccessivo()
         NuovoDatabase()
-        Dim db As String = Path.Combine(Path.GetTempPath(), "zenverel-nuovo-" & Guid.NewGuid().ToString("N") & ".db")
+        Dim db As String = Path.Combine(Path.GetTempPath(), "zenverel-nuovo-" & Guid.NewGuid().ToString("N"), "conti.db")
         Using r As New Risposte(ScegliFile(db), Risposte.Ok)
             Assert.True(SetDbName(False))
             Assert.Contains("non esiste. Vuoi crearlo?", r.Testo())
@@ -34,6 +34,15 @@ Public Class ProveDatabase
             Assert.Contains("Impossibile aprire il file. Database non modificato.", r.Testo())
         End Using
         Assert.False(CtrlAperturaDB(testo))
+    End Sub
+
+    <Fact>
+    Public Sub IlModelloDeiDatabaseNonEAccettatoComeDatabase()
+        NuovoDatabase()
+        Using r As New Risposte(ScegliFile(My.Application.Info.DirectoryPath & "/dbstruttura"), Risposte.Ok, Risposte.Annulla)
+            Assert.False(SetDbName(False))
+            Assert.Contains("Il file permette di creare dei database vuoti.", r.Testo())
+        End Using
     End Sub
 
     ''' <summary>

@@ -38,6 +38,12 @@ Public Class ProveLibroMastro
         PianoDiProva()
         Dim ID As Integer = Registrazione(1, Oggi(), "Vendita", New Object() {"D", "1", 100}, New Object() {"A", "3", 100})
         Dim f As frmMDI = ApriMDI()
+        ' The root, selected at the start, has no entry to open.
+        Using r As New Risposte()
+            f.TastiSceltaRapida(Keys.F8)
+            Assert.Equal("", r.Testo())
+        End Using
+        Assert.Equal(0, f.TabFinestre.SelectedIndex)
         f.tvPiano.SelectedNode = f.tvPiano.Nodes.Find("1", True)(0)
         Pannello(Of frmLibroMastro)(f).dgvMastro.CurrentCell = Pannello(Of frmLibroMastro)(f).dgvMastro.Rows(0).Cells(1)
         f.TastiSceltaRapida(Keys.F8)

@@ -99,6 +99,29 @@ Public Class ProvePrimaNota
     End Sub
 
     <Fact>
+    Public Sub LaDataDiBloccoSceltaNelCalendarioFermaLaModificaDiUnaRegistrazionePrecedente()
+        NuovoDatabase()
+        PianoDiProva()
+        Registrazione(1, "10/01/" & AnnoCorrente, "Vendita", New Object() {"D", "1", 100}, New Object() {"A", "3", 100})
+        Dim f As frmMDI = ApriMDI()
+        ' The picker has a window only when the toolbar has room for it.
+        f.Width = 1200
+        Application.DoEvents()
+        f.tsbBlocca.Checked = True
+        CType(CType(f.ToolStrip.Items(f.ToolStrip.Items.Count - 1), ToolStripControlHost).Control, DateTimePicker).Value = DateSerial(AnnoCorrente, 3, 15)
+        Assert.Equal("15/03/" & AnnoCorrente, dtBlocco)
+        f.TabFinestre.SelectedIndex = 1
+        f.TastiSceltaRapida(Keys.F3)
+        Pannello(Of frmRegistrazione)(f).dtpData.Value = DateSerial(AnnoCorrente, 4, 1)
+        Using r As New Risposte()
+            f.TastiSceltaRapida(Keys.F5)
+            Assert.Contains("La data della registrazione è minore della data di blocco.", r.Testo())
+        End Using
+        Assert.Equal(1, ContaRecord("Registrazioni", "Data = '10/01/" & AnnoCorrente & "'"))
+        f.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub UnNumeroGiaUsatoSpostaInAvantiLeRegistrazioniCheSeguono()
         NuovoDatabase()
         PianoDiProva()
