@@ -83,4 +83,19 @@ Public Class ProveAvvio
         f.Dispose()
     End Sub
 
+    <Fact>
+    Public Sub EsciChiedeConfermaEAnnullaLasciaApertoIlProgramma()
+        NuovoDatabase()
+        Dim f As frmMDI = ApriMDI()
+        Using r As New Risposte(Risposte.Annulla)
+            f.ExitToolStripMenuItem.PerformClick()
+            Assert.Contains("Sei sicuro di voler uscire?", r.Testo())
+        End Using
+        Assert.True(f.Visible)
+        Using r As New Risposte()
+            f.ExitToolStripMenuItem.PerformClick()
+        End Using
+        Assert.True(f.IsDisposed)
+    End Sub
+
 End Class

@@ -142,4 +142,40 @@ Public Class ProvePrimaNota
         f.Dispose()
     End Sub
 
+    Private Shared Function Righe(ByVal Tipo As String) As String
+        Dim rs As ADODB.Recordset = EseguiComando("SELECT D.Tipo, C.Codice, D.Importo, R.Numero, R.Data FROM (Dettaglio D INNER JOIN Conti C ON D.Conto_ID = C.Conto_ID) INNER JOIN Registrazioni R ON D.Registrazione_ID = R.Registrazione_ID WHERE R.Tipo = ? AND C.Anno = ? ORDER BY C.Codice", Tipo, AnnoCorrente)
+        Dim s As String = rs.Fields("Numero").Value & " " & rs.Fields("Data").Value
+        Do Until rs.EOF
+            s &= "|" & rs.Fields("Tipo").Value & " " & rs.Fields("Codice").Value & " " & rs.Fields("Importo").Value
+            rs.MoveNext()
+        Loop
+        Return s
+    End Function
+
+    ''' <summary>
+    ''' The opening entry carries the balances of last year's accounts, the closing entry brings
+    ''' this year's to zero.
+    ''' </summary>
+    <Fact>
+    Public Sub AperturaEChiusuraRiportanoISaldiDeiConti()
+        NuovoDatabase()
+        AnnoCorrente -= 1
+        PianoDiProva()
+        Registrazione(1, "10/03/" & AnnoCorrente, "Vendita", New Object() {"D", "1", 100}, New Object() {"A", "3", 100})
+        Registrazione(2, "05/04/" & AnnoCorrente, "Versamento", New Object() {"D", "21", 30}, New Object() {"A", "1", 30})
+        AnnoCorrente += 1
+        Dim f As frmMDI = ApriMDI()
+        Registrazione(1, "10/06/" & AnnoCorrente, "Vendita", New Object() {"D", "1", 50}, New Object() {"A", "3", 50})
+        Using r As New Risposte()
+            f.CreaRegistrazioneDiAperturaToolStripMenuItem.PerformClick()
+            f.CreaRegistrazioneDiChiusuraToolStripMenuItem.PerformClick()
+            Assert.Contains("Registrazione di apertura creata con successo", r.Testo())
+            Assert.Contains("Registrazione di chiusura creata con successo", r.Testo())
+        End Using
+        Assert.Equal("1 01/01/" & AnnoCorrente & "|D 1 70|D 21 30|A 3 100", Righe("A"))
+        Assert.Equal(2, CInt(GetField("Registrazioni", "Numero", "Descrizione = 'Vendita' AND YEAR(Data) = " & AnnoCorrente)))
+        Assert.Equal("3 31/12/" & AnnoCorrente & "|A 1 120|A 21 30|D 3 150", Righe("C"))
+        f.Dispose()
+    End Sub
+
 End Class

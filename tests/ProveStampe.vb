@@ -79,4 +79,25 @@ Public Class ProveStampe
         s.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Every year has its own row for a code: the scheda of a typed code is that of the year in use.
+    ''' </summary>
+    <Fact>
+    Public Sub LaSchedaDiUnCodiceDigitatoEQuellaDellAnnoInUso()
+        NuovoDatabase()
+        AnnoCorrente -= 1
+        PianoDiProva()
+        AnnoCorrente += 1
+        CtrlAnno()
+        Registrazione(1, "10/03/" & AnnoCorrente, "Vendita", New Object() {"D", "1", 100}, New Object() {"A", "3", 100})
+        Dim s As New frmStampe
+        s.Show()
+        s.tabStampe.SelectedIndex = 1
+        s.txtSchedaContoCodice.Text = "1"
+        s.CreaStruttura()
+        Stampa(TipoStampa.SchedaConto, s.structSchedaConto.Conto)
+        Assert.Equal("||1 - Cassa|||" & vbLf & "10/03/" & AnnoCorrente & "|1|Vendita|100,00||100,00" & vbLf & "||Totali|100,00|0,00|100,00", Righe())
+        s.Dispose()
+    End Sub
+
 End Class
