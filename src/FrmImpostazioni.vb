@@ -57,6 +57,9 @@ Public Class frmImpostazioni
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodInfo.GetCurrentMethod.Name
 
             btnAnnulla.DialogResult = Windows.Forms.DialogResult.Cancel
+            ' Mono sizes an AutoSize form from its fields before scaling them to its font, and the
+            ' buttons anchored Bottom land over the last field: the form keeps its own size.
+            Me.AutoSize = False
 
             'Carica i dati dei codici (se ci sono). Se no, lo prepara ad aggiungere
             CaricaDati()

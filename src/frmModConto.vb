@@ -136,6 +136,9 @@ Public Class frmModConto
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
+        ' Mono sizes an AutoSize form from its fields before scaling them to its font, and the
+        ' buttons anchored Bottom land over the last field: the form keeps its own size.
+        Me.AutoSize = False
     End Sub
     ''' <summary>
     ''' Returns False on the first failed check and also on any exception. The code is checked

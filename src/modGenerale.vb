@@ -213,6 +213,8 @@ Module modGenerale
             ' The maximum width makes long text wrap, and height 0 leaves the height unlimited.
             ' AutoSize is set first so that Height, read next, reflects the wrapped text.
             lblMsg.MaximumSize = New System.Drawing.Size(nForm.Width - pic.Image.Width - 20, 0)
+            ' Mono does not wrap an AutoSize label at its MaximumSize: its height is the wrapped one.
+            lblMsg.MinimumSize = New System.Drawing.Size(0, lblMsg.GetPreferredSize(lblMsg.MaximumSize).Height)
             ' Buttons go 10 px below whichever is taller, the label or the icon.
             If lblMsg.Top + lblMsg.Height + 10 > pic.Top + pic.Image.Height + 10 Then
                 'Se l'etichetta è più alta dell'immagine
@@ -576,6 +578,11 @@ L0:
                 .DialogResult = System.Windows.Forms.DialogResult.OK
                 .Text = "Conferma"
             End With
+            ' Mono sizes an AutoSize grid only when it paints it: the buttons follow its right edge.
+            AddHandler dg.SizeChanged, Sub()
+                                           btnCANCEL.Left = dg.Right - btnCANCEL.Width
+                                           btnOK.Left = btnCANCEL.Left - btnOK.Width - 10
+                                       End Sub
             ' ControlBox is off, so the only ways out are Conferma, Annulla or Esc.
             frmRisolvi.CancelButton = btnCANCEL
 
