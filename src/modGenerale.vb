@@ -559,6 +559,8 @@ L0:
             End With
             labelLC.Left = picROSSO.Width + 5
             labelLA.Left = picVERDE.Width + 5
+            ' Mono does not grow an AutoSize GroupBox when its labels move: it takes their size.
+            gbLegenda.Size = gbLegenda.GetPreferredSize(Size.Empty)
 
             'Creo bottone Annulla e Ok
             Dim btnCANCEL As New Button
