@@ -1209,7 +1209,7 @@ Public Class frmMDI
                 ApriImpostazioni()
             End If
 
-            ' Il controllo del blocco del piano dei conti (Timer1_Tick) parte a database aperto.
+            ' The chart-lock check (Timer1_Tick) starts once the database is open, every 5 seconds.
             Timer1.Interval = 5000
             Timer1.Enabled = True
 
