@@ -1,14 +1,6 @@
 ' The ledger of an account: frmLibroMastro (issue 7).
 Public Class ProveLibroMastro
 
-    Private Shared Function Celle(ByVal m As frmLibroMastro, ByVal Colonna As String) As String
-        Dim s As New List(Of String)
-        For Each r As DataGridViewRow In m.dgvMastro.Rows
-            s.Add(r.Cells(Colonna).Value)
-        Next
-        Return String.Join("|", s)
-    End Function
-
     <Fact>
     Public Sub IlMastroComprendeISottocontiSecondoILivelliVisibiliConSaldoETotali()
         NuovoDatabase()
@@ -19,14 +11,14 @@ Public Class ProveLibroMastro
         Dim f As frmMDI = ApriMDI()
         f.tvPiano.SelectedNode = f.tvPiano.Nodes.Find("2", True)(0)
         Dim m As frmLibroMastro = Pannello(Of frmLibroMastro)(f)
-        Assert.Equal("100,00|50,00||150,00", Celle(m, "Dare"))
-        Assert.Equal("||30,00|30,00", Celle(m, "Avere"))
-        Assert.Equal("100,00|150,00|120,00|120,00", Celle(m, "Saldo"))
+        Assert.Equal("100,00|50,00||150,00", Celle(m.dgvMastro, "Dare"))
+        Assert.Equal("||30,00|30,00", Celle(m.dgvMastro, "Avere"))
+        Assert.Equal("100,00|150,00|120,00|120,00", Celle(m.dgvMastro, "Saldo"))
         Assert.Equal("", m.dgvMastro.Rows(3).Cells(0).Value)
 
         Sql("UPDATE Conti SET NumLivelliVis = 0 WHERE Codice = '2'")
         f.VisLibroMastro("2")
-        Assert.Equal("100,00|100,00", Celle(Pannello(Of frmLibroMastro)(f), "Dare"))
+        Assert.Equal("100,00|100,00", Celle(Pannello(Of frmLibroMastro)(f).dgvMastro, "Dare"))
         f.VisLibroMastro("0")
         Assert.Equal("Totali", Pannello(Of frmLibroMastro)(f).dgvMastro.Rows(0).Cells("Descrizione").Value)
         f.Dispose()

@@ -10,14 +10,6 @@ Public Class ProvePianoConti
                End Sub
     End Function
 
-    Private Shared Function Codici(ByVal g As DataGridView) As String
-        Dim s As New List(Of String)
-        For Each r As DataGridViewRow In g.Rows
-            s.Add(r.Cells(1).Value)
-        Next
-        Return String.Join("|", s)
-    End Function
-
     <Fact>
     Public Sub F2InserisceF3ModificaF4EliminaIContiMaNonQuelliConRegistrazioni()
         NuovoDatabase()
@@ -87,13 +79,13 @@ Public Class ProvePianoConti
         f.CercaAnomalieToolStripMenuItem.PerformClick()
         Dim an As frmAnomalie = Application.OpenForms("frmAnomalie")
         an.btnAction.PerformClick()
-        Assert.Equal("4", Codici(an.dgvAnomalie))
+        Assert.Equal("4", Celle(an.dgvAnomalie, 1))
         an.btnAction.PerformClick()
         Assert.Equal("4", f.tvPiano.SelectedNode.Name)
         an.btnIndietro.PerformClick()
         an.dgvAnomalie.CurrentCell = an.dgvAnomalie.Rows(1).Cells(1)
         an.btnAction.PerformClick()
-        Assert.Equal("4|51", Codici(an.dgvAnomalie))
+        Assert.Equal("4|51", Celle(an.dgvAnomalie, 1))
         an.Dispose()
         f.Dispose()
     End Sub

@@ -84,6 +84,17 @@ Friend Module Supporto
         Return CType(f.SplitContainer2.Panel1.Controls(0), T)
     End Function
 
+    ''' <summary>
+    ''' The cells of a grid's column (a name or an index), joined by "|".
+    ''' </summary>
+    Public Function Celle(ByVal g As DataGridView, ByVal Colonna As Object) As String
+        Dim s As New List(Of String)
+        For Each r As DataGridViewRow In g.Rows
+            s.Add(r.Cells(Colonna).Value)
+        Next
+        Return String.Join("|", s)
+    End Function
+
     Public Function Oggi() As String
         Return Format(Today, "dd/MM/yyyy")
     End Function
