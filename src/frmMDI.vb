@@ -1507,7 +1507,8 @@ Public Class frmMDI
             '****************
             'Sposto tutta la numerazione delle registrazioni di un posto verso il basso
             '****************
-            If SpostaNumerazione(1, GetField("Registrazioni", "Numero", "", "Numero DESC"), AnnoCorrente) = False Then
+            ' Only when number 1 of the year is still taken once the old opening entry is deleted.
+            If EseguiComando("SELECT COUNT(*) FROM Registrazioni WHERE Numero = ? AND YEAR(Data) = ?", 1, AnnoCorrente).Fields(0).Value > 0 AndAlso SpostaNumerazione(1, GetField("Registrazioni", "Numero", "", "Numero DESC"), AnnoCorrente) = False Then
                 myMsg(TypeMsg.Errore, "Sono stati rilevati dei problemi nella creazione della registrazione di apertura." & vbNewLine &
                                        "Registrazione di apertura non creata.", "Crea registrazione di apertura")
                 cn.RollbackTrans()
@@ -1520,9 +1521,9 @@ Public Class frmMDI
             SQL = "INSERT INTO Registrazioni"
             SQL &= " (Numero, Data, Descrizione, Tipo)"
             SQL &= " VALUES("
-            ' Number 1 is free at this point because SpostaNumerazione above moved the run of
-            ' numbers starting at 1 up by one. The opening entry therefore comes first in the
-            ' year.
+            ' Number 1 is free at this point: it was free once the old opening entry was deleted,
+            ' or SpostaNumerazione above moved the run of numbers starting at 1 up by one. The
+            ' opening entry therefore comes first in the year.
             SQL &= 1
             SQL &= ", '01/01/" & AnnoCorrente & "'"
             SQL &= ", 'Bilancio di apertura'"

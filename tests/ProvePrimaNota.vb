@@ -169,6 +169,9 @@ Public Class ProvePrimaNota
         Using r As New Risposte()
             f.CreaRegistrazioneDiAperturaToolStripMenuItem.PerformClick()
             f.CreaRegistrazioneDiChiusuraToolStripMenuItem.PerformClick()
+            ' Made again, the opening entry keeps number 1 and the year's numbers keep no gap.
+            f.CreaRegistrazioneDiAperturaToolStripMenuItem.PerformClick()
+            Assert.Contains("Esiste già una registrazione di apertura", r.Testo())
             Assert.Contains("Registrazione di apertura creata con successo", r.Testo())
             Assert.Contains("Registrazione di chiusura creata con successo", r.Testo())
         End Using
