@@ -207,12 +207,12 @@ Public Class frmImpostazioni
                 ' new row.
                 If Not rs.EOF Then
 
-                    txtSocieta.Text = rs.Fields("Societa").Value
-                    txtSedeSociale.Text = rs.Fields("SedeSociale").Value
-                    txtCapitaleSociale.Text = rs.Fields("CapitaleSociale").Value
-                    txtPartitaIVA.Text = rs.Fields("PartitaIVA").Value
-                    txtIscrRegImprese.Text = rs.Fields("IscrRegImprese").Value
-                    txtREA.Text = rs.Fields("REA").Value
+                    txtSocieta.Text = NotNull(rs.Fields("Societa").Value)
+                    txtSedeSociale.Text = NotNull(rs.Fields("SedeSociale").Value)
+                    txtCapitaleSociale.Text = NotNull(rs.Fields("CapitaleSociale").Value)
+                    txtPartitaIVA.Text = NotNull(rs.Fields("PartitaIVA").Value)
+                    txtIscrRegImprese.Text = NotNull(rs.Fields("IscrRegImprese").Value)
+                    txtREA.Text = NotNull(rs.Fields("REA").Value)
 
                 Else
 

@@ -8,7 +8,7 @@ Public NotInheritable Class SplashScreen
             ' Appends this routine's name to mStrRoutinePrec on a new tab-indented line.
             mStrRoutinePrec &= vbNewLine & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
-            Me.lblVersione.Text = "Versione: " & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Revision
+            Me.lblVersione.Text = "Versione: " & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Build
 
 
         Catch ex As Exception

@@ -29,6 +29,7 @@ Public Class clsTvPiano
         Dim sql As String
         Dim tn As TreeNode = New TreeNode
         Dim nTrovato As Boolean = False
+        Dim Orfani As New List(Of KeyValuePair(Of TreeNode, String))
 
         Try
 
@@ -63,10 +64,15 @@ Public Class clsTvPiano
                     tn.Name = CStr(rsPiano("Codice").Value)
                 Else
                     ' Parents are looked up by Name anywhere in the tree. A row whose parent node
-                    ' was not added earlier in this loop gets no node.
+                    ' was not added earlier in this loop waits under the root, and is moved below
+                    ' its parent after the loop.
                     Dim tnCercato As TreeNode = FindTreeNodeKey(CStr(rsPiano("Codice_Sup").Value))
 
                     If (tnCercato Is Nothing) Then
+                        tn = tn1.Nodes.Add(rsPiano("Codice").Value & " - " & rsPiano("Nome").Value)
+                        tn.Tag = rsPiano("Codice").Value
+                        tn.Name = CStr(rsPiano("Codice").Value)
+                        Orfani.Add(New KeyValuePair(Of TreeNode, String)(tn, CStr(rsPiano("Codice_Sup").Value)))
                     Else
                         tn = tnCercato.Nodes.Add(rsPiano("Codice").Value & " - " & rsPiano("Nome").Value)
                         tn.Tag = rsPiano("Codice").Value
@@ -78,6 +84,13 @@ Public Class clsTvPiano
                 rsPiano.MoveNext()
             Loop
             rsPiano.Close()
+
+            ' A waiting row whose parent is not in the year gets no node.
+            For Each o As KeyValuePair(Of TreeNode, String) In Orfani
+                o.Key.Remove()
+                Dim tnSup As TreeNode = FindTreeNodeKey(o.Value)
+                If tnSup IsNot Nothing Then tnSup.Nodes.Add(o.Key)
+            Next
 
             Cursor.Current = Cursors.Default
 
@@ -296,6 +309,7 @@ Public Class clsTvPiano
 
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodInfo.GetCurrentMethod.Name)
+            cn.RollbackTrans()
         End Try
 
 
@@ -387,8 +401,8 @@ Public Class clsTvPiano
 
             nodeStart = pNodeStart
 
-            ' Climbs at most two levels: when neither the parent nor the grandparent has a next
-            ' sibling, the walk ends with Nothing.
+            ' Climbs until an ancestor has a next sibling: past the root, the walk ends with
+            ' Nothing.
             Do While (True)
                 If nodeStart.FirstNode Is Nothing Then
                     If nodeStart.NextNode Is Nothing Then
@@ -400,11 +414,15 @@ Public Class clsTvPiano
                                 If nodeStart.Parent.Parent Is Nothing Then
                                     Exit Do
                                 Else
-                                    If nodeStart.Parent.Parent.NextNode Is Nothing Then
+                                    nodeStart = nodeStart.Parent.Parent
+                                    Do While nodeStart.NextNode Is Nothing And nodeStart.Parent IsNot Nothing
+                                        nodeStart = nodeStart.Parent
+                                    Loop
+                                    If nodeStart.NextNode Is Nothing Then
                                         'nessun successivo
                                         Exit Do
                                     Else
-                                        nodeStart = nodeStart.Parent.Parent.NextNode
+                                        nodeStart = nodeStart.NextNode
                                     End If
 
                                 End If
@@ -495,7 +513,7 @@ Public Class clsTvPiano
         Dim Da As String
         Dim ListaCodici As String
         Dim nNRegChecked As Integer
-        Dim IDNodePrev As Integer
+        Dim IDNodePrev As String
         Dim bFullAutomatico As Boolean = False
         Dim i As Integer
 
@@ -509,13 +527,12 @@ Public Class clsTvPiano
 
             nodeFrom = TreeView1.SelectedNode
             ' The node just before the selection, or the selection itself, is reselected after the
-            ' reload. Its Name is a Codice, and codes that are not numeric fall back to 0, the
-            ' root's Name.
+            ' reload by its Name, a Codice or "0" for the root.
             nodeTo = Me.FindNodePrev(Me.TreeView1.SelectedNode, "")
             If nodeTo Is Nothing Then
                 nodeTo = Me.TreeView1.SelectedNode
             End If
-            IDNodePrev = CInt(IIf(IsNumeric(nodeTo.Name), nodeTo.Name, 0))
+            IDNodePrev = nodeTo.Name
 
             nTotConti = nodeFrom.GetNodeCount(True)
             ' Direct children first, then all descendants in brackets: 3 children holding 7 nodes
@@ -655,7 +672,7 @@ Public Class clsTvPiano
         End Try
     End Sub
 
-    Private Sub EliminaConti(ByVal s As String, ByVal pIDNodePrev As Integer)
+    Private Sub EliminaConti(ByVal s As String, ByVal pIDNodePrev As String)
         'Questa funzione privata ha il compito effettivo di eliminare i conti
         Dim rs As New ADODB.Recordset
         Dim sql As String
@@ -684,7 +701,7 @@ Public Class clsTvPiano
                 rs.UpdateBatch()
                 CaricaPiano()
 
-                tn = FindTreeNodeKey(CStr(pIDNodePrev))
+                tn = FindTreeNodeKey(pIDNodePrev)
                 If tn IsNot Nothing Then
                     tn.EnsureVisible()
                     Me.TreeView1.SelectedNode = tn
@@ -708,12 +725,14 @@ Public Class clsTvPiano
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodInfo.GetCurrentMethod.Name
 
             ' Returns 0 also when the recordset cannot be opened or an exception is logged.
-            ' EliminaConti's query excludes accounts with postings again.
-            sql = "SELECT COUNT(*) AS NREG FROM Dettaglio D INNER JOIN Conti C ON D.Conto_ID = C.Conto_ID WHERE Codice = " & inQuotes(pNode.Name) & " AND Anno = " & AnnoCorrente
+            ' Postings of any year count, as in EliminaConti's query, which excludes accounts with
+            ' postings again: the opening entry carries a code's balance into the next year.
+            sql = "SELECT COUNT(*) AS NREG FROM Dettaglio D INNER JOIN Conti C ON D.Conto_ID = C.Conto_ID WHERE Codice = " & inQuotes(pNode.Name)
             If RiapriRecordset(cn, myrs, sql) Then
                 If myrs.RecordCount > 0 Then
                     nRec = CInt(myrs(0).Value)
                 End If
+                myrs.Close()
             End If
             Return nRec
         Catch ex As Exception
@@ -839,7 +858,8 @@ Public Class clsTvPiano
             End With
             ' The buttons set DialogResult, and closing the window gives Cancel. After a logged
             ' exception the result is None, and callers go on only with OK.
-            Return frmMsg.DialogResult
+            MsgDeleteConti = frmMsg.DialogResult
+            frmMsg.Dispose()
 
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodInfo.GetCurrentMethod.Name)

@@ -135,11 +135,10 @@ Public Class frmAnomalie
                                 .Columns.Add(2, "Conto")
                                 .Columns.Item(2).Width = 290
 
-                                strSQL = "SELECT C.*"
+                                ' The inner join yields one row per matching detail line, and
+                                ' DISTINCT lists each account once.
+                                strSQL = "SELECT DISTINCT C.*"
                                 strSQL &= " FROM Conti C"
-                                ' The inner join yields one row per matching detail line, so an
-                                ' account with several postings in the year is listed several
-                                ' times.
                                 strSQL &= " INNER JOIN (Registrazioni R"
                                 strSQL &= " INNER JOIN Dettaglio D"
                                 strSQL &= " ON R.Registrazione_ID = D.Registrazione_ID)"
@@ -180,12 +179,11 @@ Public Class frmAnomalie
                                 strSQL &= " WHERE Anno = " & AnnoCorrente
                                 strSQL &= " AND Codice_Riga = 0"
                                 ' Keeps only accounts that have no child account, i.e. no Conti
-                                ' row whose Codice_Sup equals their code. The child lookup is not
-                                ' filtered by year.
+                                ' row of the year whose Codice_Sup equals their code.
                                 strSQL &= " AND NOT EXISTS("
                                 strSQL &= "SELECT Codice"
                                 strSQL &= " FROM Conti C2"
-                                strSQL &= " WHERE C2.Codice_Sup = C.Codice"
+                                strSQL &= " WHERE C2.Codice_Sup = C.Codice AND C2.Anno = " & AnnoCorrente
                                 strSQL &= ")"
 
                                 RiapriRecordset(cn, rsTemp, strSQL)
@@ -206,6 +204,7 @@ Public Class frmAnomalie
                         End Select
                 End Select
             End With
+            If rsTemp.State = ADODB.ObjectStateEnum.adStateOpen Then rsTemp.Close()
             rsTemp = Nothing
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)

@@ -1351,6 +1351,7 @@ Public Class frmMDI
                 tsbAnno.Items.Add(Rs.Fields("Anno").Value)
                 Rs.MoveNext()
             Loop
+            Rs.Close()
 
             ' With no year set, the last item is used. The query sorts years in ascending order,
             ' so this is the highest year in Conti. An empty Conti makes the index -1 and throws,
@@ -1620,7 +1621,7 @@ Public Class frmMDI
 
             myMsg(TypeMsg.Info, "Registrazione di apertura creata con successo", "Crea registrazione di apertura")
 
-            If Rs.State = 0 Then Call Rs.Close()
+            If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Call Rs.Close()
             Rs = Nothing
 
         Catch ex As Exception
@@ -1673,7 +1674,7 @@ Public Class frmMDI
 
             Loop
 
-            If Rs.State = 0 Then Call Rs.Close()
+            If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Call Rs.Close()
             Rs = Nothing
 
             ' If the query throws, the error is logged and the function returns 0, the Double
@@ -1893,7 +1894,7 @@ Public Class frmMDI
 
             myMsg(TypeMsg.Info, "Registrazione di chiusura creata con successo", "Crea registrazione di chiusura")
 
-            If Rs.State = 0 Then Call Rs.Close()
+            If Rs.State = ADODB.ObjectStateEnum.adStateOpen Then Call Rs.Close()
             Rs = Nothing
 
         Catch ex As Exception

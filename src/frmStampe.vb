@@ -117,12 +117,12 @@ Public Class frmStampe
                         NonCorrispondono &= vbCrLf & mvarStringa
                     End If
 
+                    r.Close()
+
                     If NonCorrispondono <> "" Then
                         myMsg(TypeMsg.Info, "Esistono registrazioni il cui totale dare non corrisponde al totale avere:" & vbCrLf & NonCorrispondono, "Anomalie")
                         Return False
                     End If
-
-                    r.Close()
 
                 Case 3
 

@@ -230,6 +230,7 @@ Module modGenerale
             ' Returns OK or Cancel. After an exception the function ends without Return and yields
             ' DialogResult.None.
             res = nForm.DialogResult
+            nForm.Dispose()
             Return res
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
@@ -592,19 +593,28 @@ L0:
 
             If frmRisolvi.DialogResult = System.Windows.Forms.DialogResult.OK Then
                 Dim fld As String
+                ' rsValori holds the same fields for each conflicting record, in the order of rs,
+                ' and the grid keeps that order: every nCampi rows, rs moves to its next record.
+                Dim nCampi As Integer = rsValori.RecordCount \ rs.RecordCount
+                Dim k As Integer = 0
+                Dim idxDa As Integer = 0
                 rs.MoveFirst()
                 rsValori.MoveFirst()
                 Do Until rsValori.EOF
+                    If k > 0 And k Mod nCampi = 0 Then rs.MoveNext()
+                    k = k + 1
                     fld = LTrim(RTrim(rsValori.Fields("Campi").Value))
                     Dim idx As Integer
-                    ' When no row matches, the For loop leaves idx equal to Rows.Count, which the
-                    ' next test uses to skip the field.
-                    For idx = 0 To dg.Rows.Count - 1
+                    ' The label is searched from the row after the last match. When no row
+                    ' matches, the For loop leaves idx equal to Rows.Count, which the next test
+                    ' uses to skip the field.
+                    For idx = idxDa To dg.Rows.Count - 1
                         If dg.Rows(idx).Cells(0).Value = fld Then
                             Exit For
                         End If
                     Next
                     If idx <> dg.Rows.Count Then
+                        idxDa = idx + 1
                         fld = LTrim(RTrim(rsValori.Fields("NomeDb").Value))
                         ' "Valore letto" restores OriginalValue, and "Valore attuale" takes the
                         ' UnderlyingValue loaded by the earlier Resync. "Modifica in corso" keeps
@@ -627,8 +637,9 @@ L0:
                 rs.UpdateBatch(AffectEnum.adAffectAll)
             Else
                 rs.MoveFirst()
-                rs.CancelUpdate()
+                rs.CancelBatch(AffectEnum.adAffectAll)
             End If
+            frmRisolvi.Dispose()
         Catch ex As Exception
             ' This is the code GestioneErroriSalvataggio treats as a concurrent modification, so
             ' the user gets another round of choices. Anything else is logged.
@@ -668,7 +679,7 @@ L0:
             p1 = InStr(1, s, CP) + CP.Length - 1
             p2 = InStr(p1 + 1, s, Ca)
 
-            If p1 = 0 And p2 = 0 Then
+            If InStr(1, s, CP) = 0 Or p2 = 0 Then
                 EstraiStringa = ""
             Else
                 EstraiStringa = Mid(s, p1 + 1, p2 - (p1 + 1))
@@ -703,7 +714,7 @@ L0:
             Dim i As Integer
             ' mdi is late-bound, so these members are resolved at run time on the object passed.
             ' Children are matched by Tag, and only visible ones count.
-            For i = mdi.MdiChildrenLength - 1 To 1 Step -1
+            For i = mdi.MdiChildren.Length - 1 To 0 Step -1
                 If mdi.MdiChildren(i).Tag = tag Then
                     If mdi.MdiChildren(i).Visible Then
                         mdi.MdiChildren(i).Focus()
@@ -967,8 +978,8 @@ L0:
             mStrRoutinePrec = mStrRoutinePrec & vbNewLine & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
             ' pNodeStart itself is not tested. Each step moves to the first child, or else the
-            ' next sibling, or else the parent's next sibling, or else the grandparent's next
-            ' sibling. When none exist, the search ends with Nothing.
+            ' next sibling, or else the next sibling of the nearest ancestor that has one. When
+            ' none exist, the search ends with Nothing.
             Node = pNodeStart
             Do While True
                 If Node.FirstNode Is Nothing Then
@@ -980,11 +991,16 @@ L0:
                             If Node.Parent.Parent Is Nothing Then
                                 'Siamo alla fine dell'albero
                                 Exit Do
-                            ElseIf Node.Parent.Parent.NextNode Is Nothing Then
-                                'Siamo alla fine dell'albero
-                                Exit Do
                             Else
-                                Node = Node.Parent.Parent.NextNode
+                                Node = Node.Parent.Parent
+                                Do While Node.NextNode Is Nothing And Node.Parent IsNot Nothing
+                                    Node = Node.Parent
+                                Loop
+                                If Node.NextNode Is Nothing Then
+                                    'Siamo alla fine dell'albero
+                                    Exit Do
+                                End If
+                                Node = Node.NextNode
                             End If
                         Else
                             Node = Node.Parent.NextNode
@@ -1139,15 +1155,15 @@ L0:
             mStrRoutinePrec = mStrRoutinePrec & vbNewLine & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
             cont = 0
-            Appo = 1
+            Appo = 0
             If s > "" Then
-                Do While Appo > 0
+                Do
                     ' CompareMethod.Text makes the match case-insensitive. The next search starts
                     ' one character after the last match, so overlapping occurrences are each
                     ' counted.
                     Appo = InStr(Appo + 1, s, c, CompareMethod.Text)
                     If Appo > 0 Then cont = cont + 1
-                Loop
+                Loop While Appo > 0
             End If
             Return cont
         Catch ex As Exception
@@ -1294,7 +1310,7 @@ L0:
                 Dim f As Form
 
                 For Each f In My.Application.OpenForms
-                    If f IsNot frm And frm.Enabled Then
+                    If f IsNot frm And f.Enabled Then
                         mFormDisabilitati.Add(f)
                         f.Enabled = False
                     End If
@@ -1325,7 +1341,7 @@ L0:
             Else
                 BrowserWeb = pPage
             End If
-            If InStr(1, BrowserWeb, "http://", vbTextCompare) = 0 And BrowserWeb <> "about:blank" Then BrowserWeb = "http://" & BrowserWeb
+            If InStr(1, BrowserWeb, "http://", vbTextCompare) = 0 And InStr(1, BrowserWeb, "https://", vbTextCompare) = 0 And BrowserWeb <> "about:blank" Then BrowserWeb = "http://" & BrowserWeb
             System.Diagnostics.Process.Start(BrowserWeb)
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)

@@ -106,7 +106,7 @@ L1:
 
                 End Select
 
-                If Not EsisteFile(Database) Then
+                If Database > "" AndAlso Not EsisteFile(Database) Then
                     If myMsg(TypeMsg.YesNo, "Il database " & Database & " non esiste. Vuoi crearlo?", MsgTitolo) = Windows.Forms.DialogResult.OK Then
                         If Not CreaDb(Database) Then
                             Database = ""
@@ -276,6 +276,7 @@ ErrorHandler:
 
         Catch ex As Exception
             Call WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
+            If Cn.State = ADODB.ObjectStateEnum.adStateOpen Then Cn.Close()
         End Try
 
     End Function

@@ -188,13 +188,19 @@ Namespace ADODB
         End Sub
 
         Public Sub CancelUpdate()
-            Dim r As Riga = Corrente()
-            If r.Stato = Riga.StatoRiga.Nuova Then
-                Togli(r)
-            Else
-                r.Valori = CType(r.Originali.Clone(), Object())
-                r.Accetta()
-            End If
+            CancelBatch(AffectEnum.adAffectCurrent)
+        End Sub
+
+        ' Drops the pending changes of the rows that AffectRecords names.
+        Public Sub CancelBatch(Optional ByVal AffectRecords As AffectEnum = AffectEnum.adAffectAll)
+            For Each r As Riga In Righe(AffectRecords)
+                If r.Stato = Riga.StatoRiga.Nuova Then
+                    Togli(r)
+                Else
+                    r.Valori = CType(r.Originali.Clone(), Object())
+                    r.Accetta()
+                End If
+            Next
         End Sub
 
         Public Sub Delete()
