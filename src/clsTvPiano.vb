@@ -68,16 +68,11 @@ Public Class clsTvPiano
                     ' its parent after the loop.
                     Dim tnCercato As TreeNode = FindTreeNodeKey(CStr(rsPiano("Codice_Sup").Value))
 
-                    If (tnCercato Is Nothing) Then
-                        tn = tn1.Nodes.Add(rsPiano("Codice").Value & " - " & rsPiano("Nome").Value)
-                        tn.Tag = rsPiano("Codice").Value
-                        tn.Name = CStr(rsPiano("Codice").Value)
-                        Orfani.Add(New KeyValuePair(Of TreeNode, String)(tn, CStr(rsPiano("Codice_Sup").Value)))
-                    Else
-                        tn = tnCercato.Nodes.Add(rsPiano("Codice").Value & " - " & rsPiano("Nome").Value)
-                        tn.Tag = rsPiano("Codice").Value
-                        tn.Name = CStr(rsPiano("Codice").Value)
-                    End If
+                    If (tnCercato Is Nothing) Then tnCercato = tn1
+                    tn = tnCercato.Nodes.Add(rsPiano("Codice").Value & " - " & rsPiano("Nome").Value)
+                    tn.Tag = rsPiano("Codice").Value
+                    tn.Name = CStr(rsPiano("Codice").Value)
+                    If tnCercato Is tn1 Then Orfani.Add(New KeyValuePair(Of TreeNode, String)(tn, CStr(rsPiano("Codice_Sup").Value)))
 
                 End If
 
