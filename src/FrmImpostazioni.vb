@@ -38,7 +38,7 @@ Public Class frmImpostazioni
 
             If e.KeyCode = Keys.F1 Then
 
-                frmMDI.ApriGuida(12)
+                frmMDI.ApriGuida(PagineGuida.Impostazioni)
 
             End If
 

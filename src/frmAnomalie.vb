@@ -32,7 +32,7 @@ Public Class frmAnomalie
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
             ' F1 works anywhere on the form because KeyPreview is on.
             If e.KeyCode = Keys.F1 Then
-                frmMDI.ApriGuida(2)
+                frmMDI.ApriGuida(PagineGuida.CercaAnomalie)
             End If
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)

@@ -35,73 +35,73 @@ Public Class frmHelp
 
             'scelta pagina da caricare
             Select Case mHelpID
-                Case 0
+                Case PagineGuida.Bilancio
                     'pagina del bilancio
                     wbHelp.Navigate(strP & "Bilancio.html")
-                Case 1
+                Case PagineGuida.CambiaDatabase
                     'cambia database
                     wbHelp.Navigate(strP & "CambiaDatabase.html")
-                Case 2
+                Case PagineGuida.CercaAnomalie
                     'cerca anomalie
                     wbHelp.Navigate(strP & "CercaAnomalie.html")
-                Case 3
+                Case PagineGuida.CollegaConto
                     'collega conto
                     wbHelp.Navigate(strP & "CollegaConto.html")
-                Case 4
+                Case PagineGuida.ComeCreareDatabase
                     'come creare database
                     wbHelp.Navigate(strP & "ComeCreareDatabase.html")
-                Case 5
+                Case PagineGuida.ComeCreareRegistrazioni
                     'Come si inseriscono le registrazioni
                     wbHelp.Navigate(strP & "ComeCreareRegistrazioni.html")
-                Case 6
+                Case PagineGuida.ComeModPianoConti
                     'Come si inseriscono nuovi conti nel piano dei conti
                     wbHelp.Navigate(strP & "ComeModPianoConti.html")
-                Case 7
+                Case PagineGuida.ComeVisBilancio
                     'Come si visualizza e si stampa un nuovo bilancio
                     wbHelp.Navigate(strP & "ComeVisBilancio.html")
-                Case 8
+                Case PagineGuida.CreaRegApertura
                     'Crea registrazione apertura
                     wbHelp.Navigate(strP & "CreaRegApertura.html")
-                Case 9
+                Case PagineGuida.CreaRegChiusura
                     'crea registrazione chiusura
                     wbHelp.Navigate(strP & "CreaRegChiusura.html")
-                Case 10
+                Case PagineGuida.CreditiDebiti
                     'crediti debiti
                     wbHelp.Navigate(strP & "CreditiDebiti.html")
-                Case 11
+                Case PagineGuida.GestioneBilanci
                     'gestione bilanci
                     wbHelp.Navigate(strP & "GestioneBilanci.html")
-                Case 12
+                Case PagineGuida.Impostazioni
                     'le impostazioni
                     wbHelp.Navigate(strP & "Impostazioni.html")
-                Case 13
+                Case PagineGuida.ModConto
                     'modifica conto
                     wbHelp.Navigate(strP & "ModConto.html")
-                Case 14
+                Case PagineGuida.ModRegistrazione
                     'modifica registrazione
                     wbHelp.Navigate(strP & "ModRegistrazione.html")
-                Case 15
+                Case PagineGuida.PianoConti
                     'il pianoc conti
                     wbHelp.Navigate(strP & "PianoConti.html")
-                Case 16
+                Case PagineGuida.PrimaNota
                     'il prospetto prima nota
                     wbHelp.Navigate(strP & "PrimaNota.html")
-                Case 17
+                Case PagineGuida.ScegliConto
                     'scegli conto
                     wbHelp.Navigate(strP & "ScegliConto.html")
-                Case 18
+                Case PagineGuida.StampaAltro
                     'stampa altro
                     wbHelp.Navigate(strP & "StampaAltro.html")
-                Case 19
+                Case PagineGuida.StampaLibroGiornale
                     'stampa libro giornale
                     wbHelp.Navigate(strP & "StampaLibroGiornale.html")
-                Case 20
+                Case PagineGuida.StampaSchedaConto
                     'stampa scheda conto
                     wbHelp.Navigate(strP & "StampaSchedaConto.html")
-                Case 21
+                Case PagineGuida.StampaSituazioneContabile
                     'stampa situazione contabile
                     wbHelp.Navigate(strP & "StampaSituazioneContabile.html")
-                Case 22
+                Case PagineGuida.Tasti
                     wbHelp.Navigate(strP & "Tasti.html")
                     'tasti di scelta rapida
             End Select

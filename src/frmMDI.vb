@@ -107,14 +107,13 @@ Public Class frmMDI
             ' shortcuts go through this one method.
             Call TastiSceltaRapida(e.KeyCode, e.Control, e.Alt, e.Shift)
 
-            ' F1 opens the separate help window on page 15 for the chart or page 16 for the
-            ' journal.
+            ' F1 opens the separate help window on the chart's page or the journal's page.
             If e.KeyCode = Keys.F1 Then
                 Select Case TabFinestre.SelectedIndex
                     Case 0
-                        ApriGuida(15)
+                        ApriGuida(PagineGuida.PianoConti)
                     Case 1
-                        ApriGuida(16)
+                        ApriGuida(PagineGuida.PrimaNota)
                 End Select
             End If
 
@@ -1910,7 +1909,7 @@ Public Class frmMDI
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
             mStrRoutinePrec &= vbNewLine & vbTab & currentMethod.Name
 
-            Call ApriGuida(4)
+            Call ApriGuida(PagineGuida.ComeCreareDatabase)
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodInfo.GetCurrentMethod().Name)
         End Try

@@ -215,7 +215,7 @@ Public Class frmModConto
         Try
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
             ' KeyPreview lets the form see F1 even while a child control has focus.
-            If e.KeyCode = Keys.F1 Then frmMDI.ApriGuida(13)
+            If e.KeyCode = Keys.F1 Then frmMDI.ApriGuida(PagineGuida.ModConto)
         Catch ex As Exception
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try

@@ -28,7 +28,7 @@ Public Class frmPianoConti
             mStrRoutinePrec = mStrRoutinePrec & vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
             ' The form has KeyPreview set, so F1 is seen wherever the focus is.
-            If e.KeyCode = Keys.F1 Then frmMDI.ApriGuida(17)
+            If e.KeyCode = Keys.F1 Then frmMDI.ApriGuida(PagineGuida.ScegliConto)
 
         Catch ex As Exception
             ' Errors are logged and not rethrown, so the form stays open.

@@ -238,13 +238,13 @@ Public Class frmStampe
             If e.KeyCode = Keys.F1 Then
                 Select Case tabStampe.SelectedIndex
                     Case 0
-                        frmMDI.ApriGuida(19)
+                        frmMDI.ApriGuida(PagineGuida.StampaLibroGiornale)
                     Case 1
-                        frmMDI.ApriGuida(20)
+                        frmMDI.ApriGuida(PagineGuida.StampaSchedaConto)
                     Case 2
-                        frmMDI.ApriGuida(21)
+                        frmMDI.ApriGuida(PagineGuida.StampaSituazioneContabile)
                     Case 3
-                        frmMDI.ApriGuida(18)
+                        frmMDI.ApriGuida(PagineGuida.StampaAltro)
                 End Select
             End If
 
