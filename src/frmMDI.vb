@@ -656,7 +656,7 @@ Public Class frmMDI
 
             ' The user is asked first. The archive and lock checks below can still refuse after a
             ' Yes.
-            If myMsg(CType(2, TypeMsg), "Eliminare la registrazione " & NumReg & " del " & DataReg & "?", "Elimina registrazione") = vbCancel Then Exit Sub
+            If myMsg(TypeMsg.YesNo, "Eliminare la registrazione " & NumReg & " del " & DataReg & "?", "Elimina registrazione") = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
             If ContaRecord("Archivio", "Anno = " & AnnoCorrente) > 0 Then
                 myMsg(TypeMsg.Errore, "Non è possibile eliminare le registrazioni poichè il bilancio dell'anno corrente è stato archiviato.", "Elimina registrazione")
@@ -1471,7 +1471,7 @@ Public Class frmMDI
 
                 If myMsg(TypeMsg.YesNo, "Esiste già una registrazione di apertura." & vbNewLine &
                        "Continuando la vecchia registrazione verrà sostituita da quella corrente e non sarà più possibile recuperarla." & vbNewLine & vbNewLine &
-                       "Continuare?", "Crea registrazione di apertura") = vbCancel Then Exit Sub
+                       "Continuare?", "Crea registrazione di apertura") = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
                 ID = GetField("Registrazioni", "Registrazione_ID", "Tipo = 'A' AND YEAR(Data) = " & AnnoCorrente, "")
 
@@ -1772,7 +1772,7 @@ Public Class frmMDI
 
                 If myMsg(TypeMsg.YesNo, "Esiste già una registrazione di chiusura." & vbNewLine &
                        "Continuando la vecchia registrazione verrà sostituita da quella corrente e non sarà più possibile recuperarla." & vbNewLine & vbNewLine &
-                       "Continuare?", "Crea registrazione di chiusura") = vbCancel Then Exit Sub
+                       "Continuare?", "Crea registrazione di chiusura") = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
                 ID = GetField("Registrazioni", "Registrazione_ID", "Tipo = 'C' AND YEAR(Data) = " & AnnoCorrente, "")
 

@@ -41,14 +41,14 @@ Public Class frmStampe
             mStrRoutinePrec += vbCrLf & vbTab & Reflection.MethodBase.GetCurrentMethod().Name
 
             Select Case tabStampe.SelectedIndex
-                Case 0
+                Case TipoStampa.LibroGiornale
                     ' Formatting and converting back drops the time of day, so only the calendar
                     ' dates are compared.
                     If CDate(Format(dtpLibroGiornaleDal.Value, "dd/MM/yyyy")) > CDate(Format(dtpLibroGiornaleAl.Value, "dd/MM/yyyy")) Then
                         myMsg(TypeMsg.Errore, "Date non corrette", "")
                         Return False
                     End If
-                Case 1
+                Case TipoStampa.SchedaConto
                     If Not IsNumeric(txtSchedaContoConto_ID.Text) Then
                         If myMsg(TypeMsg.YesNo, "Non inserendo un conto verranno stampate le schede di tutti quelli utilizzati. Continuare?", "Stampa scheda conto") = Windows.Forms.DialogResult.Cancel Then
                             Return False
@@ -58,7 +58,7 @@ Public Class frmStampe
                         myMsg(TypeMsg.Errore, "Date non corrette", "")
                         Return False
                     End If
-                Case 2
+                Case TipoStampa.Situazione
                     'Situazione contabile
                     If CDate(Format(dtpSituazioneDal.Value, "dd/MM/yyyy")) > CDate(Format(dtpSituazioneAl.Value, "dd/MM/yyyy")) Then
                         myMsg(TypeMsg.Errore, "Date non corrette", "")
@@ -124,7 +124,7 @@ Public Class frmStampe
                         Return False
                     End If
 
-                Case 3
+                Case TipoStampa.Altro
 
             End Select
 
@@ -142,12 +142,12 @@ Public Class frmStampe
             mStrRoutinePrec += vbCrLf & vbTab & Reflection.MethodBase.GetCurrentMethod().Name
 
             Select Case tabStampe.SelectedIndex
-                Case 0
+                Case TipoStampa.LibroGiornale
                     'Libro giornale
                     structLibroGiornale.Dal = CDate(Format(dtpLibroGiornaleDal.Value, "dd/MM/yyyy"))
                     structLibroGiornale.Al = CDate(Format(dtpLibroGiornaleAl.Value, "dd/MM/yyyy"))
 
-                Case 1
+                Case TipoStampa.SchedaConto
                     'Scheda conto
                     If Not IsNumeric(txtSchedaContoConto_ID.Text) Then
                         ' An account of 0 stands for all used accounts, the case confirmed in
@@ -159,12 +159,12 @@ Public Class frmStampe
                     structSchedaConto.Dal = CDate(Format(dtpSchedaContoDal.Value, "dd/MM/yyyy"))
                     structSchedaConto.Al = CDate(Format(dtpSchedaContoAl.Value, "dd/MM/yyyy"))
 
-                Case 2
+                Case TipoStampa.Situazione
                     'Situazione contabile
                     structSituazione.Dal = CDate(Format(dtpSituazioneDal.Value, "dd/MM/yyyy"))
                     structSituazione.Al = CDate(Format(dtpSituazioneAl.Value, "dd/MM/yyyy"))
 
-                Case 3
+                Case TipoStampa.Altro
                     'Altro
                     If rbPianoConti.Checked Then structAltro.PianoConti = True
 
@@ -237,13 +237,13 @@ Public Class frmStampe
 
             If e.KeyCode = Keys.F1 Then
                 Select Case tabStampe.SelectedIndex
-                    Case 0
+                    Case TipoStampa.LibroGiornale
                         frmMDI.ApriGuida(PagineGuida.StampaLibroGiornale)
-                    Case 1
+                    Case TipoStampa.SchedaConto
                         frmMDI.ApriGuida(PagineGuida.StampaSchedaConto)
-                    Case 2
+                    Case TipoStampa.Situazione
                         frmMDI.ApriGuida(PagineGuida.StampaSituazioneContabile)
-                    Case 3
+                    Case TipoStampa.Altro
                         frmMDI.ApriGuida(PagineGuida.StampaAltro)
                 End Select
             End If
