@@ -27,8 +27,7 @@ Public Class clsTvPiano
 
         Dim rsPiano As New ADODB.Recordset
         Dim sql As String
-        Dim tn As TreeNode = New TreeNode
-        Dim nTrovato As Boolean = False
+        Dim tn As TreeNode
         Dim Orfani As New List(Of KeyValuePair(Of TreeNode, String))
 
         Try
@@ -215,9 +214,9 @@ Public Class clsTvPiano
                     ' -1 maps to index 0 (all levels) and 0 to index 1 (parent only); other values
                     ' are a level count shown as text. The save below reverses this mapping.
                     Select Case mRSConto("NumLivelliVis").Value
-                        Case CInt(-1)
+                        Case -1
                             .cmbLivelli.SelectedIndex = 0
-                        Case CInt(0)
+                        Case 0
                             .cmbLivelli.SelectedIndex = 1
                         Case Else
                             .cmbLivelli.Text = CStr(mRSConto("NumLivelliVis").Value)
@@ -280,9 +279,9 @@ Public Class clsTvPiano
                 mRSConto("Tipo").Value = Mid(.cmbTipo.Text, 1, 1)
                 Select Case .cmbLivelli.SelectedIndex
                     Case 0 'tutti i livelli
-                        mRSConto("NumLivelliVis").Value = CInt(-1)
+                        mRSConto("NumLivelliVis").Value = -1
                     Case 1 'solo il conto superiore
-                        mRSConto("NumLivelliVis").Value = CInt(0)
+                        mRSConto("NumLivelliVis").Value = 0
                     Case Else
                         mRSConto("NumLivelliVis").Value = .cmbLivelli.Text
                 End Select
@@ -451,7 +450,6 @@ Public Class clsTvPiano
     Public Function FindNodePrev(ByVal pNodeStart As TreeNode, ByVal pText As String) As TreeNode
 
         Dim nodeStart As TreeNode
-        Dim rTemp As TreeNode
 
         Try
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodInfo.GetCurrentMethod.Name
@@ -499,13 +497,11 @@ Public Class clsTvPiano
         'l'eliminazione del conto stesso ne comporta necessariamente l'eliminazione di tutti i sottoconti collegati
         'NB: l'eliminazione può avvenire SOLO se su nessuno dei conti coinvolti ci sono registrazioni.
         Dim msg As String
-        Dim nTotConti As Integer
         Dim sNTotConti As String
         Dim Chi As String
         Dim nodeFrom As TreeNode
         Dim nodeTo As TreeNode
         Dim nodeOld As TreeNode
-        Dim Da As String
         Dim ListaCodici As String
         Dim nNRegChecked As Integer
         Dim IDNodePrev As String
@@ -529,7 +525,6 @@ Public Class clsTvPiano
             End If
             IDNodePrev = nodeTo.Name
 
-            nTotConti = nodeFrom.GetNodeCount(True)
             ' Direct children first, then all descendants in brackets: 3 children holding 7 nodes
             ' in all gives "3 (7)".
             sNTotConti = CStr(Me.TreeView1.SelectedNode.GetNodeCount(False)) & " (" & CStr(nodeFrom.GetNodeCount(True)) & ")"
@@ -548,7 +543,6 @@ Public Class clsTvPiano
 
             nodeTo = nodeFrom
             Chi = ""
-            Da = nodeFrom.FullPath
             ListaCodici = ""
             msg = ""
 
@@ -738,10 +732,6 @@ Public Class clsTvPiano
 
     Public Function MsgDeleteConti(ByVal pMsg1 As String, ByVal pText As String, ByVal pMsg2 As String, Optional ByVal pTitolo As String = "") As DialogResult
 
-        Dim colorChiaro, colorScuro As Color
-        colorChiaro = modGlobali.colorChiaro
-        colorScuro = modGlobali.colorScuro
-
         Dim frmMsg As Form
         Dim lbl1, lbl2 As Label
         Dim txtText As TextBox
@@ -822,7 +812,6 @@ Public Class clsTvPiano
                     .Image = My.Resources.Immagini.Ok
                     .TextImageRelation = TextImageRelation.ImageBeforeText
                     .DialogResult = DialogResult.OK
-                    .Left = CInt(frmMsg.Width / 2 - btnOK.Width / 2)
                     ' Centres the OK/Annulla pair. With a 600-wide form and default 75-wide
                     ' buttons, OK starts at 220 and Annulla at 305.
                     .Left = CInt(frmMsg.Width / 2 - (btnOK.Width * 2 + 10) / 2)

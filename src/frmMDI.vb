@@ -85,7 +85,6 @@ Public Class frmMDI
     End Sub
 
     Private Sub frmMDI_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
-        Dim k As Integer
 
         Try
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()

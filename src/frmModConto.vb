@@ -60,10 +60,10 @@ Public Class frmModConto
                 If CInt(txtNRiga.Text) > 0 Then
                     txtBilancioID.Text = GetField("Bilancio", "Bilancio_ID", "CSTR(Codice_Riga)=" & inQuotes(txtNRiga.Text) & " AND (Tipo_Riga = 'I' OR Tipo_Riga = 'H')", "")
                 Else
-                    txtBilancioID.Text = CStr(0)
+                    txtBilancioID.Text = "0"
                 End If
             Else
-                txtBilancioID.Text = CStr(0)
+                txtBilancioID.Text = "0"
             End If
             ' Set on every change of the line number, including when the lookup finds nothing.
             txtSalva.Text = CStr(True)

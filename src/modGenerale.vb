@@ -134,9 +134,6 @@ Module modGenerale
 
     'The my new Msg function
     Public Function myMsg(ByVal Tipo As TypeMsg, ByVal strMsg As String, Optional ByVal strTitolo As String = "") As System.Windows.Forms.DialogResult
-        Dim colot As System.Drawing.Color = colorChiaro
-        Dim colos As System.Drawing.Color = colorScuro
-
         Try
             mStrRoutinePrec = mStrRoutinePrec & vbNewLine & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
@@ -153,7 +150,7 @@ Module modGenerale
                 .FormBorderStyle = FormBorderStyle.FixedDialog
                 .TopMost = True
                 .Icon = gIcon
-                .BackColor = colot
+                .BackColor = colorChiaro
             End With
 
             pic = New PictureBox
@@ -174,13 +171,13 @@ Module modGenerale
             ' OK is centred on the outer width. With width 400 and the default button width 75,
             ' Left is 400/2 - 75/2 = 162.5, stored as 162.
             btnOk.Left = (nForm.Width) / 2 - btnOk.Width / 2
-            btnOk.BackColor = colos
+            btnOk.BackColor = colorScuro
 
             btnNo = New Button
             btnNo.Image = My.Resources.Immagini.Annulla
             btnNo.TextImageRelation = TextImageRelation.ImageBeforeText
             btnNo.DialogResult = DialogResult.Cancel
-            btnNo.BackColor = colos
+            btnNo.BackColor = colorScuro
 
             Select Case Tipo
                 Case TypeMsg.Errore
