@@ -39,7 +39,7 @@ Public Class frmMDI
 
 #Region "Eventi"
 
-    Private Sub ExitToolsStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExitToolStripMenuItem.Click
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExitToolStripMenuItem.Click
         Try
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
             ' Every method in this class adds its own name to mStrRoutinePrec on entry, building a

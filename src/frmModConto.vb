@@ -87,11 +87,11 @@ Public Class frmModConto
             If txtBilancioID.Text <> txtBilancioID.Name Then
                 If txtBilancioID.Text <> "" Then
                     txtDescrizione.Text = LTrim(GetField("Bilancio", "Descrizione", "Bilancio_ID=" & txtBilancioID.Text, ""))
-                    Dim mStrRiga As String = LTrim(GetField("Bilancio", "Codice_Riga", "Bilancio_ID=" & txtBilancioID.Text, ""))
+                    Dim strRiga As String = LTrim(GetField("Bilancio", "Codice_Riga", "Bilancio_ID=" & txtBilancioID.Text, ""))
                     ' Assigns only when the value differs. Otherwise this handler and
                     ' txtNRiga_TextChanged would keep setting each other's text.
-                    If txtNRiga.Text <> mStrRiga Then
-                        txtNRiga.Text = mStrRiga
+                    If txtNRiga.Text <> strRiga Then
+                        txtNRiga.Text = strRiga
                     End If
                 Else
                     txtDescrizione.Text = ""

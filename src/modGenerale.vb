@@ -38,7 +38,7 @@ Module modGenerale
     ''' <summary>
     ''' Buffer length in characters for profile reads. A longer value comes back truncated to fit.
     ''' </summary>
-    Public Const MAX_LENGHT_STRING As Short = 1024
+    Public Const MAX_LENGTH_STRING As Short = 1024
     ''' <summary>
     ''' Errore and Info show only OK. YesNo adds Annulla, and Esc or Annulla gives Cancel.
     ''' </summary>
@@ -115,11 +115,11 @@ Module modGenerale
 
             Dim szTemp As String
             ' The buffer is filled in place by the API, so it is allocated up front.
-            szTemp = New String(Chr(0), MAX_LENGHT_STRING)
+            szTemp = New String(Chr(0), MAX_LENGTH_STRING)
             ' Returns the number of characters copied, without the terminating null. An absent key
             ' yields the default "" and 0. Example: value "abc" gives i = 3 and Left gives "abc",
             ' dropping the padding.
-            i = GetPrivateProfileStringByKeyName(Section, key, "", szTemp, MAX_LENGHT_STRING, File)
+            i = GetPrivateProfileStringByKeyName(Section, key, "", szTemp, MAX_LENGTH_STRING, File)
             If i < 1 Then
                 szTemp = ""
             Else
@@ -427,8 +427,8 @@ L0:
                 .Icon = gIcon
             End With
 
-            Dim labELtop As New Label
-            With labELtop
+            Dim labelTop As New Label
+            With labelTop
                 .Parent = frmRisolvi
                 .Text = "Scegliere, facendo doppio click nell'ultima colonna, il valore da inserire nel campo a cui si riferisce la riga."
                 .AutoSize = True

@@ -21,7 +21,7 @@ Module modGlobali
     ''' <summary>
     ''' Both names are Integer, since As Integer covers the whole list.
     ''' </summary>
-    Public strLivello, AnnoCorrente As Integer
+    Public gLivelloUtente, AnnoCorrente As Integer
     Public dtBlocco As String
     Public gTrial As Boolean = False
     Public Const gVers As String = "vchmDXChubUrFuImksXTIgujuwdXcrVl"

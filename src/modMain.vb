@@ -314,7 +314,7 @@ L1:
                             GoTo L1
                         Else
                             strUser = win.txtUser.Text
-                            strLivello = LivelloUtente
+                            gLivelloUtente = LivelloUtente
                             Login = True
                         End If
 

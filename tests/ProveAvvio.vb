@@ -31,7 +31,7 @@ Public Class ProveAvvio
             Assert.Contains("L'utente indicato non esiste.", r.Testo())
         End Using
         Assert.Equal("mario", strUser)
-        Assert.Equal(1, strLivello)
+        Assert.Equal(1, gLivelloUtente)
     End Sub
 
     <Fact>
