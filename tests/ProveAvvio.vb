@@ -1,4 +1,4 @@
-' The start (issue 2), the login and the trial with its registration (issue 5).
+' The start, the login and the trial with its registration.
 Public Class ProveAvvio
 
     Private Shared Function Accedi(ByVal User As String, ByVal Password As String) As Action(Of Form)

@@ -1,4 +1,4 @@
-' The balance sheet: frmBilancio in its three modes (issue 8).
+' The balance sheet: frmBilancio in its three modes.
 Public Class ProveBilancio
 
     Private Shared Function Riga(ByVal b As frmBilancio, ByVal CodiceRiga As Integer) As DataGridViewRow

@@ -1,6 +1,6 @@
 Imports System.IO
 
-' The database through the ADODB stand-in (issue 3): the choice of a new database and the conflict.
+' The database through the ADODB stand-in: the choice of a new database and the conflict.
 Public Class ProveDatabase
 
     Private Shared ReadOnly ScegliFile As Func(Of String, Action(Of Form)) =

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 
-' Help pages, program files and the information boxes (issue 10).
+' Help pages, program files and the information boxes.
 Public Class ProveGuida
 
     Private Shared Function Campo(ByVal o As Object, ByVal Nome As String) As Object

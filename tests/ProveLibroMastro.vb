@@ -1,4 +1,4 @@
-' The ledger of an account: frmLibroMastro (issue 7).
+' The ledger of an account: frmLibroMastro.
 Public Class ProveLibroMastro
 
     <Fact>

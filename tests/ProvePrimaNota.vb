@@ -1,4 +1,4 @@
-' The journal: frmPrimaNota and frmRegistrazione driven by frmMDI's keys (issue 6).
+' The journal: frmPrimaNota and frmRegistrazione driven by frmMDI's keys.
 Public Class ProvePrimaNota
 
     <Fact>

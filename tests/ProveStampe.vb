@@ -1,4 +1,4 @@
-' The prints of the Stampa menu (issue 9): the lines that each one draws in the preview.
+' The prints of the Stampa menu: the lines that each one draws in the preview.
 Public Class ProveStampe
 
     Private Shared Function Righe() As String
