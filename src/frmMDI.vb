@@ -1187,7 +1187,7 @@ Public Class frmMDI
             ' changed.
             If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
 
-            cn.Open("PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" & strDatabase & ";")
+            cn.Open(strConnection & strDatabase & ";")
             ' The client-side cursor is what makes Recordset.RecordCount give a real count for the
             ' checks in this class.
             cn.CursorLocation = ADODB.CursorLocationEnum.adUseClient

@@ -44,7 +44,7 @@ Public Class frmStampe
                 Case TipoStampa.LibroGiornale
                     ' Formatting and converting back drops the time of day, so only the calendar
                     ' dates are compared.
-                    If CDate(Format(dtpLibroGiornaleDal.Value, "dd/MM/yyyy")) > CDate(Format(dtpLibroGiornaleAl.Value, "dd/MM/yyyy")) Then
+                    If CDate(Format(dtpLibroGiornaleDal.Value, strFormatoDataShort)) > CDate(Format(dtpLibroGiornaleAl.Value, strFormatoDataShort)) Then
                         myMsg(TypeMsg.Errore, "Date non corrette", "")
                         Return False
                     End If
@@ -54,13 +54,13 @@ Public Class frmStampe
                             Return False
                         End If
                     End If
-                    If CDate(Format(dtpSchedaContoDal.Value, "dd/MM/yyyy")) > CDate(Format(dtpSchedaContoAl.Value, "dd/MM/yyyy")) Then
+                    If CDate(Format(dtpSchedaContoDal.Value, strFormatoDataShort)) > CDate(Format(dtpSchedaContoAl.Value, strFormatoDataShort)) Then
                         myMsg(TypeMsg.Errore, "Date non corrette", "")
                         Return False
                     End If
                 Case TipoStampa.Situazione
                     'Situazione contabile
-                    If CDate(Format(dtpSituazioneDal.Value, "dd/MM/yyyy")) > CDate(Format(dtpSituazioneAl.Value, "dd/MM/yyyy")) Then
+                    If CDate(Format(dtpSituazioneDal.Value, strFormatoDataShort)) > CDate(Format(dtpSituazioneAl.Value, strFormatoDataShort)) Then
                         myMsg(TypeMsg.Errore, "Date non corrette", "")
                         Return False
                     End If
@@ -144,8 +144,8 @@ Public Class frmStampe
             Select Case tabStampe.SelectedIndex
                 Case TipoStampa.LibroGiornale
                     'Libro giornale
-                    structLibroGiornale.Dal = CDate(Format(dtpLibroGiornaleDal.Value, "dd/MM/yyyy"))
-                    structLibroGiornale.Al = CDate(Format(dtpLibroGiornaleAl.Value, "dd/MM/yyyy"))
+                    structLibroGiornale.Dal = CDate(Format(dtpLibroGiornaleDal.Value, strFormatoDataShort))
+                    structLibroGiornale.Al = CDate(Format(dtpLibroGiornaleAl.Value, strFormatoDataShort))
 
                 Case TipoStampa.SchedaConto
                     'Scheda conto
@@ -156,13 +156,13 @@ Public Class frmStampe
                     Else
                         structSchedaConto.Conto = CInt(txtSchedaContoConto_ID.Text)
                     End If
-                    structSchedaConto.Dal = CDate(Format(dtpSchedaContoDal.Value, "dd/MM/yyyy"))
-                    structSchedaConto.Al = CDate(Format(dtpSchedaContoAl.Value, "dd/MM/yyyy"))
+                    structSchedaConto.Dal = CDate(Format(dtpSchedaContoDal.Value, strFormatoDataShort))
+                    structSchedaConto.Al = CDate(Format(dtpSchedaContoAl.Value, strFormatoDataShort))
 
                 Case TipoStampa.Situazione
                     'Situazione contabile
-                    structSituazione.Dal = CDate(Format(dtpSituazioneDal.Value, "dd/MM/yyyy"))
-                    structSituazione.Al = CDate(Format(dtpSituazioneAl.Value, "dd/MM/yyyy"))
+                    structSituazione.Dal = CDate(Format(dtpSituazioneDal.Value, strFormatoDataShort))
+                    structSituazione.Al = CDate(Format(dtpSituazioneAl.Value, strFormatoDataShort))
 
                 Case TipoStampa.Altro
                     'Altro

@@ -254,7 +254,7 @@ ErrorHandler:
             mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
             sqlCmd = "SELECT * FROM Garrarex"
-            Cn.Open("PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" & db & ";")
+            Cn.Open(strConnection & db & ";")
             If Not RiapriRecordset(Cn, Rs, sqlCmd) Then
                 Valido = False
 
@@ -352,7 +352,7 @@ L1:
         Dim RsUtenti As ADODB.Recordset
         Dim Trovato As Boolean = False
 
-        CnUtenti.Open("PROVIDER=Microsoft.Jet.OLEDB.4.0;Data Source=" & strDatabase & ";")
+        CnUtenti.Open(strConnection & strDatabase & ";")
         Try
             Cmd.ActiveConnection = CnUtenti
             Cmd.CommandType = ADODB.CommandTypeEnum.adCmdText
