@@ -1,6 +1,3 @@
-''' <summary>
-''' Handlers receive TabPageChangeEventArgs rather than plain EventArgs.
-''' </summary>
 Public Delegate Sub SelectedTabPageChangeEventHandler(ByVal sender As Object, ByVal e As TabPageChangeEventArgs)
 
 Public Class TabPageChangeEventArgs

@@ -5,7 +5,6 @@ Public NotInheritable Class SplashScreen
     Private Sub SplashScreen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Try
-            ' Appends this routine's name to mStrRoutinePrec on a new tab-indented line.
             mStrRoutinePrec &= vbNewLine & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
             Me.lblVersione.Text = "Versione: " & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Build

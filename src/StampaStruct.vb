@@ -1,6 +1,3 @@
-''' <summary>
-''' An unassigned TipoStampa variable holds LibroGiornale, the zero member.
-''' </summary>
 Public Enum TipoStampa
     LibroGiornale
     SchedaConto
@@ -8,9 +5,6 @@ Public Enum TipoStampa
     Altro
 End Enum
 
-''' <summary>
-''' Being a structure, each assignment copies the Dal/Al range.
-''' </summary>
 Public Structure StampaLibroGiornale
     Public Dal As Date
     Public Al As Date

@@ -812,8 +812,7 @@ Public Class clsTvPiano
                     .Image = My.Resources.Immagini.Ok
                     .TextImageRelation = TextImageRelation.ImageBeforeText
                     .DialogResult = DialogResult.OK
-                    ' Centres the OK/Annulla pair. With a 600-wide form and default 75-wide
-                    ' buttons, OK starts at 220 and Annulla at 305.
+                    ' Centres the OK/Annulla pair.
                     .Left = CInt(frmMsg.Width / 2 - (btnOK.Width * 2 + 10) / 2)
                     .Top = lbl2.Top + lbl2.Height + 10
                     .BackColor = colorScuro

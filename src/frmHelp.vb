@@ -8,8 +8,6 @@ Public Class frmHelp
         End Get
         Set(ByVal Value As Integer)
             Try
-                ' Adds this routine's name to the shared call trail. The trail grows with every
-                ' call and is never trimmed here.
                 mStrRoutinePrec += vbCrLf & vbTab & Reflection.MethodInfo.GetCurrentMethod.Name
 
                 ' The field must be set before CaricaPagina, which reads it. Assigning the same

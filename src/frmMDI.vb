@@ -42,9 +42,6 @@ Public Class frmMDI
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExitToolStripMenuItem.Click
         Try
             Dim currentMethod = System.Reflection.MethodInfo.GetCurrentMethod()
-            ' Every method in this class adds its own name to mStrRoutinePrec on entry, building a
-            ' call trail. Exceptions are passed to WriteLog and not rethrown, so a failing step
-            ' only ends the method it happens in, and the caller carries on.
             mStrRoutinePrec &= vbNewLine & vbTab & currentMethod.Name
 
             Me.Close()

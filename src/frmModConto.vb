@@ -26,8 +26,6 @@ Public Class frmModConto
         End Get
         Set(ByVal Value As Integer)
             Try
-                ' The routine name is appended to the shared trace before any work, so a logged
-                ' error shows the call path.
                 mStrRoutinePrec &= vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
                 mIDSup = Value
             Catch ex As Exception

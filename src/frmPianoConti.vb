@@ -24,14 +24,12 @@ Public Class frmPianoConti
 
     Private Sub frmPianoConti_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         Try
-            ' Every handler appends its name here, building a trail of the routines entered.
             mStrRoutinePrec = mStrRoutinePrec & vbCrLf & vbTab & System.Reflection.MethodBase.GetCurrentMethod.Name
 
             ' The form has KeyPreview set, so F1 is seen wherever the focus is.
             If e.KeyCode = Keys.F1 Then frmMDI.ApriGuida(PagineGuida.ScegliConto)
 
         Catch ex As Exception
-            ' Errors are logged and not rethrown, so the form stays open.
             WriteLog(ex.Message, System.Reflection.MethodBase.GetCurrentMethod.Name)
         End Try
     End Sub

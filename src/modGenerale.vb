@@ -168,8 +168,7 @@ Module modGenerale
             btnOk.Image = My.Resources.Immagini.Ok
             btnOk.TextImageRelation = TextImageRelation.ImageBeforeText
             btnOk.DialogResult = DialogResult.OK
-            ' OK is centred on the outer width. With width 400 and the default button width 75,
-            ' Left is 400/2 - 75/2 = 162.5, stored as 162.
+            ' OK is centred on the outer width.
             btnOk.Left = (nForm.Width) / 2 - btnOk.Width / 2
             btnOk.BackColor = colorScuro
 
@@ -198,8 +197,7 @@ Module modGenerale
                     btnOk.Text = "OK"
                     btnNo.Parent = nForm
                     btnNo.Text = "Annulla"
-                    ' OK and Annulla with a 10 px gap are centred as a pair: 200 - (75 + 75 +
-                    ' 10)/2 = 120 for OK, and 75 + 120 + 10 = 205 for Annulla.
+                    ' OK and Annulla with a 10 px gap are centred as a pair.
                     btnOk.Left = (nForm.Width / 2) - ((btnOk.Width + btnNo.Width + 10) / 2)
                     btnNo.Left = btnOk.Width + btnOk.Left + 10
                     If strTitolo = "" Then strTitolo = "Richiesta di informazioni"
@@ -1203,8 +1201,7 @@ L0:
             x2 = c.Parent.Width
             y1 = c.Height
             x1 = c.Width
-            ' Uses the parent's outer size. Example: parent width 300 and control width 75 give
-            ' Left = 112.5, stored as 112.
+            ' Uses the parent's outer size.
             If Orizzontal Then c.Left = (x2 / 2) - (x1 / 2)
             If Vertical Then c.Top = (y2 / 2) - (y1 / 2)
 

@@ -18,9 +18,6 @@ Module modGlobali
     Public strGuida As String = My.Application.Info.DirectoryPath & "\Guida\"
     Public gNumLivelliDefault As Integer = 1
 
-    ''' <summary>
-    ''' Both names are Integer, since As Integer covers the whole list.
-    ''' </summary>
     Public gLivelloUtente, AnnoCorrente As Integer
     Public dtBlocco As String
     Public gTrial As Boolean = False
@@ -44,9 +41,6 @@ Module modGlobali
     Public colorHeader As System.Drawing.Color = colorChiaro
 
 
-    ''' <summary>
-    ''' cn stays Nothing until it is assigned.
-    ''' </summary>
     Public gIcon As Icon = My.Forms.frmMDI.Icon, cn As Connection
 
     Public Enum PagineGuida
