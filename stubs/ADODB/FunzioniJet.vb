@@ -5,7 +5,7 @@ Imports Mono.Data.Sqlite
 
 Namespace ADODB
 
-    Friend Module Date_Jet
+    Friend Module DateJet
         Public Function Data(ByVal v As Object) As Date?
             If TypeOf v Is Date Then Return CDate(v)
             Dim d As Date
